@@ -1,0 +1,55 @@
+Partial Class frmStrafkosten
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lvZeitverguetung As ListView
+    Friend WithEvents ColumnHeader1 As ColumnHeader
+    Friend WithEvents ColumnHeader2 As ColumnHeader
+    Friend WithEvents ColumnHeader3 As ColumnHeader
+    Friend WithEvents ColumnHeader4 As ColumnHeader
+    Friend WithEvents cmdZeitverguetungAendern As LawSchaltflaeche
+    Friend WithEvents cmdZeitverguetungHinzufügen As LawSchaltflaeche
+    Friend WithEvents lblZeitverguetung_Stundensatz As Label
+    Friend WithEvents txtZeitverguetung_Stunden As TextBox
+    Friend WithEvents lblZeitverguetung_Dauer As Label
+    Friend WithEvents cmdZeitverguetungLoeschen As LawSchaltflaeche
+    Friend WithEvents cmdAusZeiterfassung As LawSchaltflaeche
+    Friend WithEvents txtZeitverguetung_Beschreibung As ComboBox
+    Friend WithEvents cmdTaetigkeitenBearbeiten As LawSchaltflaeche
+    Friend WithEvents optVerguetungsvereinbarung_3a As RadioButton
+    Friend WithEvents optGebuehrenvereinbarung_34 As RadioButton
+    Friend WithEvents lblVereinbarung_Bezeichnung As Label
+    Friend WithEvents txtVereinbarung_Bezeichnung As TextBox
+    Friend WithEvents hwZeitnachweis As LawHinweis
+    Friend WithEvents lblZeitverguetung_Beschreibung As Label
+    Friend WithEvents lblZeitverguetung_Titel As Label
+    Friend WithEvents txtPauschalverguetung_Betrag As TextBox
+    Friend WithEvents lblPauschalverguetung_Betrag As Label
+    Friend WithEvents txtPauschalverguetung_Erlaeuterung As TextBox
+    Friend WithEvents lblPauschalverguetung_Erlaeuterung As Label
+    Friend WithEvents lblPauschalverguetung_Titel As Label
+    Friend WithEvents cmdVerguetungsvereinbarung_Verwerfen As LawSchaltflaeche
+    Friend WithEvents lblZeitverguetung_Takt As Label
+    Friend WithEvents txtZeitverguetung_Takt As TextBox
+    Friend WithEvents lblZeitverguetung_TaktEinheit As Label
+    Friend WithEvents tsVereinbarung As LawUmschalter
+    Friend WithEvents tsbVereinbarungZeit As ToolStripButton
+    Friend WithEvents tsbVereinbarungPauschal As ToolStripButton
+    Friend WithEvents tsbVereinbarungAuslagen As ToolStripButton
+    Friend WithEvents pnlVereinbarungZeit As Panel
+    Friend WithEvents pnlVereinbarungPauschal As Panel
+    Friend WithEvents pnlVereinbarungAuslagen As Panel
+    Friend WithEvents lblZeitverguetung_Datum As Label
+    Friend WithEvents dtpZeitverguetung_Datum As DateTimePicker
+    Friend WithEvents colZeitverguetung_Datum As ColumnHeader
+    Friend WithEvents lblVereinbarteAuslagen_Titel As Label
+    Friend WithEvents lblVereinbarteAuslagen_Bezeichnung As Label
+    Friend WithEvents txtVereinbarteAuslagen_Bezeichnung As TextBox
+    Friend WithEvents lblVereinbarteAuslagen_Betrag As Label
+    Friend WithEvents txtVereinbarteAuslagen_Betrag As TextBox
+    Friend WithEvents lblVereinbarteAuslagen_Anzahl As Label
+    Friend WithEvents txtVereinbarteAuslagen_Anzahl As TextBox
+    Friend WithEvents lblVereinbarteAuslagen_Summe As Label
+    Friend WithEvents txtVereinbarteAuslagen_Summe As TextBox
+    Friend WithEvents cmdVereinbarteAuslagenHinzufuegen As LawSchaltflaeche
+    Friend WithEvents cmdVereinbarteAuslagenAendern As LawSchaltflaeche
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmStrafkosten
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmdVereinbarteAuslagenLoeschen As LawSchaltflaeche
+    Friend WithEvents lvVereinbarteAuslagen As System.Windows.Forms.ListView
+    Friend WithEvents colVereinbarteAuslagen_Bezeichnung As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colVereinbarteAuslagen_Betrag As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colVereinbarteAuslagen_Anzahl As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colVereinbarteAuslagen_Summe As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lblVereinbarteAuslagen_Gesamt As System.Windows.Forms.Label
+    Friend WithEvents txtVereinbarteAuslagen_Gesamt As System.Windows.Forms.TextBox
+    Friend WithEvents chkWeitereAuslagenRVG As System.Windows.Forms.CheckBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents frZeitverguetung As System.Windows.Forms.GroupBox
+    Friend WithEvents frPauschalverguetung As System.Windows.Forms.GroupBox
+    Friend WithEvents lblVereinbarung_insgesamt As System.Windows.Forms.Label
+    Friend WithEvents txtVerguetungvereinbarungInsgesamt As System.Windows.Forms.TextBox
+    Friend WithEvents ToolStripButtonNeu As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItemMusterrechnung As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents dlgSpeichern As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents ToolStripEinstellungen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents frVorschuesse As LawRahmen
+    Friend WithEvents txtVorschuss_Betrag As System.Windows.Forms.TextBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents txtVorschuss_Summe As System.Windows.Forms.TextBox
+    Friend WithEvents lvVorschuss As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cmdVorschussAendern As LawSchaltflaeche
+    Friend WithEvents cmdVorschussHinzufuegen As LawSchaltflaeche
+    Friend WithEvents lblVorschuss_Betrag As System.Windows.Forms.Label
+    Friend WithEvents cmdVorschussLoeschen As LawSchaltflaeche
+    Friend WithEvents txtVorschuss_Bezeichnung As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_Vorschuss_Bezeichnung As System.Windows.Forms.Label
+    Friend WithEvents cmdVorschuesse_verwerfen As LawSchaltflaeche
+    Friend WithEvents ColumnHeaderVDatum As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeaderVNummer As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeaderVArt As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lblVorschuss_Nummer As System.Windows.Forms.Label
+    Friend WithEvents txtVorschuss_Nummer As System.Windows.Forms.TextBox
+    Friend WithEvents lblVorschuss_Datum As System.Windows.Forms.Label
+    Friend WithEvents lblVorschuss_Hinweis As System.Windows.Forms.Label
+    Friend WithEvents dtpVorschuss_Datum As System.Windows.Forms.DateTimePicker
+    Friend WithEvents lblVorschuss_Zweck As System.Windows.Forms.Label
+    Friend WithEvents optVorschuss_Verguetung As System.Windows.Forms.RadioButton
+    Friend WithEvents txtVorschuss_Satz As System.Windows.Forms.TextBox
+    Friend WithEvents lblVorschuss_Prozent As System.Windows.Forms.Label
+    Friend WithEvents optVorschuss_Durchlaufend As System.Windows.Forms.RadioButton
+    Friend WithEvents ToolStripMenuItemPfadeinstellungen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButtonTextbausteinverwaltung As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip_Platzhalter As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripButtonRVG As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolStripMenuItemRVG2025 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemRVG2021 As System.Windows.Forms.ToolStripMenuItem
+End Class

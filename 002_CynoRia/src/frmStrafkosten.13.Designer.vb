@@ -1,0 +1,54 @@
+Partial Class frmStrafkosten
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripMenuItemRVG2013 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemRVG2004 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PicBoxLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents fr_7001_2_Ermittlungsverfahren As System.Windows.Forms.GroupBox
+    Friend WithEvents rb7002_E As System.Windows.Forms.RadioButton
+    Friend WithEvents lbl7002_E As System.Windows.Forms.Label
+    Friend WithEvents rb7001_E As System.Windows.Forms.RadioButton
+    Friend WithEvents lbl7001_E As System.Windows.Forms.Label
+    Friend WithEvents lbl7001_E_Betrag As System.Windows.Forms.Label
+    Friend WithEvents txt7001_E As System.Windows.Forms.TextBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents fr7001_2_Hauptsache As System.Windows.Forms.Panel
+    Friend WithEvents rb7002 As System.Windows.Forms.RadioButton
+    Friend WithEvents lbl7002 As System.Windows.Forms.Label
+    Friend WithEvents rb7001 As System.Windows.Forms.RadioButton
+    Friend WithEvents lbl7001 As System.Windows.Forms.Label
+    Friend WithEvents lbl7001_Betrag As System.Windows.Forms.Label
+    Friend WithEvents txt7001 As System.Windows.Forms.TextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents chk7001_2_Ermittlungsverfahren As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStripMenuItemRechnungErstellen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemVorlageBearbeiten As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemStandardbriefkopf_Menue As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemRechnungInGeoeffnetesDokument_Menue As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemVorschau_Menue As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemRVGVersionAuswaehlen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemMandatsverwaltung As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparatorPKH_Menue As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemPKHAntrag_Menue As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparatorPKH As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemPKHAntrag As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents txt7000_1d_farbig As System.Windows.Forms.TextBox
+    Friend WithEvents txt7000_1c_farbig As System.Windows.Forms.TextBox
+    Friend WithEvents txt7000_1b_farbig As System.Windows.Forms.TextBox
+    Friend WithEvents txt7000_1a_farbig As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents txtKopienInsgesamt_farbig As System.Windows.Forms.TextBox
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents lbEinArbeitsgang As System.Windows.Forms.Label
+    Friend WithEvents txtArbeitsgang As System.Windows.Forms.TextBox
+    Friend WithEvents txt7000_2_Arbeitsgang As System.Windows.Forms.TextBox
+    Friend WithEvents txtSonstigeAuslagenSteuerpflichtigBegruendung As System.Windows.Forms.TextBox
+    Friend WithEvents lblSonstigeAuslagenSteuerpflichtigBezeichnung As System.Windows.Forms.Label
+    Friend WithEvents txtSonstigeAuslagenNichtSteuerpflichtigBegruendung As System.Windows.Forms.TextBox
+    Friend WithEvents lblSonstigeAuslagenNichtsteuerpflichtigBegruendung As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmStrafkosten
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmsSeparator1 As ToolStripSeparator
+    Friend WithEvents cmsErhoehen As ToolStripMenuItem
+    Friend WithEvents cmsErniedrigen As ToolStripMenuItem
+    Friend WithEvents cmsAnrechnung As ToolStripMenuItem
+    Friend WithEvents cmsSeparator2 As ToolStripSeparator
+    Friend WithEvents cmsNachOben As ToolStripMenuItem
+    Friend WithEvents cmsNachUnten As ToolStripMenuItem
+    Friend WithEvents cmsSeparatorVerschieben As ToolStripSeparator
+    Friend WithEvents cmsLoeschen As ToolStripMenuItem
+    Friend WithEvents cmsBegruendung As ToolStripMenuItem
+    Friend WithEvents panelVerfahrensdaten As Panel
+    Friend WithEvents frAdresse As LawRahmen
+    Friend WithEvents frAbrechnung As LawRahmen
+    Friend WithEvents frVerguetungKarte As LawRahmen
+    Friend WithEvents frRechnungsartKarte As LawRahmen
+    Friend WithEvents lblRNZeile As Label
+    Friend WithEvents lblVorsteuerZeile As Label
+    Friend WithEvents frEmpfaenger As LawRahmen
+    Friend WithEvents lblAnrede As Label
+    Friend WithEvents cboAnrede As ComboBox
+    Friend WithEvents lblTitel As Label
+    Friend WithEvents txtKaeufer_Titel As TextBox
+    Friend WithEvents lblZusatz As Label
+    Friend WithEvents txtKaeufer_Zusatz As TextBox
+    Friend WithEvents chkBriefanredeAnpassen As CheckBox
+    Friend WithEvents lblPartei1 As Label
+    Friend WithEvents txtPartei1 As TextBox
+    Friend WithEvents lblPartei2 As Label
+    Friend WithEvents txtPartei2 As TextBox
+    Friend WithEvents cmdPKHErklaerungen As LawSchaltflaeche
+    Friend WithEvents txtAdresse As TextBox
+    Friend WithEvents txtBriefanrede As TextBox
+    Friend WithEvents txtAdressat As TextBox
+    Friend WithEvents txtGeschaeftszeichen As TextBox
+    Friend WithEvents lblAdresseManuell As Label
+    Friend WithEvents lblBriefanrede As Label
+    Friend WithEvents lblAdresskuerzel As Label
+    Friend WithEvents lblGeschäftszeichen As Label
+    Friend WithEvents frRechnungsnummer As Panel
+    Friend WithEvents optRNaus As RadioButton
+    Friend WithEvents txtRNmanuell As TextBox
+    Friend WithEvents optRNmanuell As RadioButton
+    Friend WithEvents txtRNautomatisch As TextBox
+    Friend WithEvents optRNautomatisch As RadioButton
+    Friend WithEvents frVorsteuerabzug As Panel
+    Friend WithEvents optVorsteuer As RadioButton
+    Friend WithEvents optKeineVorsteuer As RadioButton
+    Friend WithEvents frRechnungsart As Panel
+    Friend WithEvents optVorschussrechnung As RadioButton
+    Friend WithEvents opt464bStPO As RadioButton
+    Friend WithEvents opt55RVGVorschuss As RadioButton
+    Friend WithEvents opt55RVG As RadioButton
+    Friend WithEvents opt55RVGPKH As RadioButton
+End Class

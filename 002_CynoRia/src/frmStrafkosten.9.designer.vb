@@ -1,0 +1,57 @@
+Partial Class frmStrafkosten
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents opt11RVG As System.Windows.Forms.RadioButton
+    Friend WithEvents optRechnung As System.Windows.Forms.RadioButton
+    Friend WithEvents frVerguetungsart As System.Windows.Forms.Panel
+    Friend WithEvents optPflichtverteidiger As System.Windows.Forms.RadioButton
+    Friend WithEvents optWahlanwalt As System.Windows.Forms.RadioButton
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents tvTreeView As LawBaum
+    Friend WithEvents lblHinweis As System.Windows.Forms.Label
+    Friend WithEvents lblPflichtverteidigung As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents panelAuslagen As System.Windows.Forms.Panel
+    Friend WithEvents fr7000 As LawRahmen
+    Friend WithEvents txt7000_1a As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtKopieKosten As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents txt7000_1d As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txt7000_1c As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents txt7000_1b As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents txtKopienInsgesamt As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents lbl7000_1_Kopien As System.Windows.Forms.Label
+    Friend WithEvents fr7000_2 As LawRahmen
+    Friend WithEvents lbl7000_2_Dateiversendung As System.Windows.Forms.Label
+    Friend WithEvents lblDateiversendung As System.Windows.Forms.Label
+    Friend WithEvents txtDateiversendung As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents txt7000_2 As System.Windows.Forms.TextBox
+    Friend WithEvents cmdVerwerfenKopien As LawSchaltflaeche
+    Friend WithEvents cmdDateiversendungverwerfen As LawSchaltflaeche
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents fr7003_7006 As LawRahmen
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents cmd7003_7006_Reiseauslagen_verwerfen As LawSchaltflaeche
+    Friend WithEvents lbl7003_titel As System.Windows.Forms.Label
+    Friend WithEvents lbl7003 As System.Windows.Forms.Label
+    Friend WithEvents txt7003_Betrag As System.Windows.Forms.TextBox
+    Friend WithEvents txt7003_km As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents lbl7004_titel As System.Windows.Forms.Label
+    Friend WithEvents lbl7004 As System.Windows.Forms.Label
+    Friend WithEvents txt7004_Betrag As System.Windows.Forms.TextBox
+    Friend WithEvents lbl7005_Titel As System.Windows.Forms.Label
+    Friend WithEvents txtReisebeschreibung As System.Windows.Forms.TextBox
+    Friend WithEvents lblReisebeschreibung As System.Windows.Forms.Label
+    Friend WithEvents cmdLoeschen As LawSchaltflaeche
+    Friend WithEvents lblAuslandszuschlag As System.Windows.Forms.Label
+    Friend WithEvents txtAbwesenheit As System.Windows.Forms.TextBox
+    Friend WithEvents lblAbwesenheit As System.Windows.Forms.Label
+    Friend WithEvents cmdBearbeiten As LawSchaltflaeche
+End Class
