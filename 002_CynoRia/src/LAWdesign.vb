@@ -22,6 +22,7 @@ Public Class LawLeiste
     Inherits ToolStrip
 
     Public Sub New()
+        MyBase.New()
 
         Renderer = New clsDesignRenderer(False)
         GripStyle = ToolStripGripStyle.Hidden
@@ -38,6 +39,7 @@ Public Class LawBand
     Inherits ToolStrip
 
     Public Sub New()
+        MyBase.New()
 
         Renderer = New clsDesignRenderer(True)
         GripStyle = ToolStripGripStyle.Hidden
@@ -61,6 +63,7 @@ Public Class LawUmschalter
     ''' </summary>
     Private bolLayout As Boolean
     Public Sub New()
+        MyBase.New()
 
         Renderer = New clsSegmentRenderer
         GripStyle = ToolStripGripStyle.Hidden

@@ -47,7 +47,7 @@ Friend Class frmEinstellungen
         ' prüfen, ob Pfad zu Mandatsverwaltung besteht
         '
 
-        Dim bdMandatePfad As String = grundstellungen.get_strQuanoBexPfad("bdmandate.ini")
+        Dim bdMandatePfad As String = grundstellungen.strQuanoBexPfad("bdmandate.ini")
         If bdMandatePfad <> "" Then
             Dim strZeile As String
             FileOpen(1, bdMandatePfad, OpenMode.Input)

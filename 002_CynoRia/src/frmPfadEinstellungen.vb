@@ -21,6 +21,20 @@ Public Class frmPfadEinstellungen
     End Sub
 
 
+    ''' <summary>
+    ''' Ordner auswählen lassen
+    ''' </summary>
+    ''' <returns>Der gewählte Ordner, "" bei Abbruch</returns>
+    Private Function Ordner_waehlen(owner As IWin32Window, strTitel As String, strStartpfad As String) As String
+
+        Using dlg As New FolderBrowserDialog With {.Description = strTitel, .SelectedPath = strStartpfad, .ShowNewFolderButton = True}
+            If dlg.ShowDialog(owner) = DialogResult.OK Then Return dlg.SelectedPath
+        End Using
+        Return ""
+
+    End Function
+
+
     Private Sub Pfad_waehlen(txt As TextBox, strTitel As String)
 
         Dim pfadOrdner = Ordner_waehlen(Me, strTitel, txt.Text)

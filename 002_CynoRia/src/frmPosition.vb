@@ -350,10 +350,10 @@ Public Class frmPosition
         For i = 0 To lstAnrechnungen.Count - 1
             Dim a As clsAnrechnungseingabe = lstAnrechnungen(i).Item1
 
-            ' Only deductions of type Abzuziehen on the whole fee are summed. The entry being
+            ' Only deductions on the whole fee (rules "GESAMT:", GesamtTeil > 0) are summed. The entry being
             ' edited is skipped so that its own old value is not counted as already deducted; a
             ' new entry (index -1) sees the sum of all of them.
-            If i <> intIndex AndAlso Not (a.Regel Is Nothing) AndAlso a.Regel.Art = emAnrechnungsart.Abzuziehen AndAlso a.Regel.GesamtTeil = emGesamtTeil.Gesamt Then decBisher += a.Wert
+            If i <> intIndex AndAlso Not (a.Regel Is Nothing) AndAlso a.Regel.GesamtTeil > 0 Then decBisher += a.Wert
         Next
 
         ' A result of Nothing leaves the list and the change flag untouched.

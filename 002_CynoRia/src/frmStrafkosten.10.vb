@@ -109,8 +109,8 @@ Partial Public Class frmStrafkosten
         End If
         ' The row text carries the rate and the value, so it is rewritten before the amount and
         ' before the totals are recalculated.
-        Me(intAnzahl) = Positionstext(strKennung, dblSatzNeu, dblWert)    'Positionstext mit dem manuell eingegebenen Gebührensatz
-        set_PosBetrag(intAnzahl, Format(dblWertGebuehr, "#,##0.00 €"))
+        Me(intAnzahl) = modSatzrahmen.Positionstext(strKennung, dblSatzNeu, dblWert)    'Positionstext mit dem manuell eingegebenen Gebührensatz
+        PosBetrag(intAnzahl) = Format(dblWertGebuehr, "#,##0.00 €")
         Neu_Rechnen()
     End Sub
     Private Sub Wert_manuell_geaendert(intAnzahl As Integer, strEingabe As String)
@@ -142,8 +142,8 @@ Partial Public Class frmStrafkosten
                 If dblWertGebuehr = 0 Then
                     Zeile_anzeigen(intAnzahl)
                 Else
-                    Me(intAnzahl) = Positionstext(strKennung, dblSatz, dblWert)
-                    set_PosBetrag(intAnzahl, Format(dblWertGebuehr, "#,##0.00 €"))
+                    Me(intAnzahl) = modSatzrahmen.Positionstext(strKennung, dblSatz, dblWert)
+                    PosBetrag(intAnzahl) = Format(dblWertGebuehr, "#,##0.00 €")
                     Neu_Rechnen()
                 End If
             End If
@@ -181,7 +181,7 @@ Partial Public Class frmStrafkosten
         Dim dblWert As Double, dblMinimum As Double, dblMaximum As Double
         Dim dblNeuerBetrag As Double
         If intAnzahl < 0 Or intAnzahl >= dgvGebuehren.Rows.Count Then Exit Sub
-        If Not IsNumeric(get_PosBetrag(intAnzahl)) Then Exit Sub
+        If Not IsNumeric(PosBetrag(intAnzahl)) Then Exit Sub
         strGebuehrposition = Me(intAnzahl)
         If Not Positionstext_lesen(strGebuehrposition, dblSatz, dblWert) Then Exit Sub
         strKennung = Gebuehrenname(Me(intAnzahl))    'Welchen Rahmen der Satz nicht überschreiten darf.
@@ -189,7 +189,7 @@ Partial Public Class frmStrafkosten
         ' overwritten below.
         If Not Satzrahmen_suchen(strKennung, dblMinimum, dblMaximum, dblBetrag) Then Exit Sub
         If dblMinimum = dblMaximum Then Exit Sub    'Die Gebühr hat einen festen Satz
-        dblNeuerBetrag = Math.Round(CDbl(get_PosBetrag(intAnzahl)), 2)
+        dblNeuerBetrag = Math.Round(CDbl(PosBetrag(intAnzahl)), 2)
         Satzgebuehr_ermitteln(strKennung, dblWert, dblSatz)
         ' If the current rate already reproduces the amount to within half a cent, the row is left
         ' unchanged. This stops every recalculation from rewriting the rate.
@@ -205,8 +205,8 @@ Partial Public Class frmStrafkosten
         If dblSatzNeu > dblMaximum Then dblSatzNeu = dblMaximum
         Satzgebuehr_ermitteln(strKennung, dblWert, dblSatzNeu)
         dblBetrag = dblWertGebuehr
-        Me(intAnzahl) = Positionstext(strKennung, dblSatzNeu, dblWert)
-        set_PosBetrag(intAnzahl, Format(dblBetrag, "#,##0.00 €"))
+        Me(intAnzahl) = modSatzrahmen.Positionstext(strKennung, dblSatzNeu, dblWert)
+        PosBetrag(intAnzahl) = Format(dblBetrag, "#,##0.00 €")
         ' Because the rate is rounded or clamped, the recomputed amount can differ from the entry.
         ' In the example above, 1.50 × 333.00 € = 499.50 €, so the user is told that the amount
         ' was adjusted. A difference below half a cent is silent.
@@ -220,28 +220,28 @@ Partial Public Class frmStrafkosten
     Private Function Betrag_pruefen(intAnzahl As Integer, bolSchwellePruefen As Boolean) As Boolean    'Manuelle Eingabe des Betrages: Wird die Schwelle überschritten?, Wird einer der Rahmen verlassen?
         Dim dblBetrag As Double, dblMinimum As Double, dblMaximum As Double, dblSchwelle As Double
         If intAnzahl < 0 Or intAnzahl >= dgvGebuehren.Rows.Count Then Return True
-        If Not IsNumeric(get_PosBetrag(intAnzahl)) Then Return True
+        If Not IsNumeric(PosBetrag(intAnzahl)) Then Return True
         If Not Rahmen_ermitteln(intAnzahl, dblMinimum, dblMaximum, dblSchwelle) Then Return True
-        dblBetrag = Math.Round(CDbl(get_PosBetrag(intAnzahl)), 2)
+        dblBetrag = Math.Round(CDbl(PosBetrag(intAnzahl)), 2)
         If dblBetrag < dblMinimum Then
             MsgBox("Der Betrag unterschreitet die Mindestgebühr von " & Format(dblMinimum, "#,##0.00 €") & "." & vbCrLf & "Er wird auf die Mindestgebühr gesetzt.", vbInformation, "QuanoBex RVG premium: Gebührenrahmen")
-            set_PosBetrag(intAnzahl, Format(dblMinimum, "#,##0.00 €"))
+            PosBetrag(intAnzahl) = Format(dblMinimum, "#,##0.00 €")
             Return False
         ElseIf dblBetrag > dblMaximum Then
             MsgBox("Der Betrag überschreitet die Höchstgebühr von " & Format(dblMaximum, "#,##0.00 €") & "." & vbCrLf & "Er wird auf die Höchstgebühr gesetzt.", vbInformation, "QuanoBex RVG premium: Gebührenrahmen")
-            set_PosBetrag(intAnzahl, Format(dblMaximum, "#,##0.00 €"))
+            PosBetrag(intAnzahl) = Format(dblMaximum, "#,##0.00 €")
             Return False
         ElseIf bolSchwellePruefen And dblSchwelle > 0 And dblBetrag > dblSchwelle Then
             ' If the user does not confirm going above the threshold, the amount is capped at the
             ' threshold itself.
             If Not Schwelle_bestaetigen(dblSchwelle, True) Then
-                set_PosBetrag(intAnzahl, Format(dblSchwelle, "#,##0.00 €"))
+                PosBetrag(intAnzahl) = Format(dblSchwelle, "#,##0.00 €")
                 Return False
             End If
         End If
         ' The amount is rewritten only when its text differs from the standard "#,##0.00 €" form,
         ' which avoids needless cell updates.
-        If Not get_PosBetrag(intAnzahl) = Format(dblBetrag, "#,##0.00 €") Then set_PosBetrag(intAnzahl, Format(dblBetrag, "#,##0.00 €"))
+        If Not PosBetrag(intAnzahl) = Format(dblBetrag, "#,##0.00 €") Then PosBetrag(intAnzahl) = Format(dblBetrag, "#,##0.00 €")
         Return True
     End Function
     Private Function Rahmen_ermitteln(intAnzahl As Integer, ByRef dblUntergrenze As Double, ByRef dblObergrenze As Double, ByRef dblSchwelle As Double) As Boolean
@@ -319,6 +319,12 @@ Partial Public Class frmStrafkosten
                 Return False
         End Select
     End Function
+    ''' <summary>
+    ''' Höhe der Gebührentabelle und die Lage der folgenden Elemente nach geänderten Zeilenhöhen anpassen
+    ''' </summary>
+    Private Sub Layout_anpassen()
+        Position_anpassen(20)
+    End Sub
     Private Sub Position_anpassen(intAbstand As Integer)
         Dim intTop As Integer, intZeilenhoehe As Integer
         If Not panelAuslagen.Visible AndAlso PanelBerechnung.AutoScrollMinSize <> Size.Empty Then PanelBerechnung.AutoScrollMinSize = Size.Empty
@@ -360,23 +366,23 @@ Partial Public Class frmStrafkosten
             ' Offset rows count toward the fee sum, but they are not clamped and are not part of
             ' the flat-rate basis.
             If Ist_Anrechnungszeile(intGebuehr) Then
-                If IsNumeric(get_PosBetrag(intGebuehr)) Then dblAktuelleSumme += CDbl(get_PosBetrag(intGebuehr))
-            ElseIf IsNumeric(get_PosBetrag(intGebuehr)) Then
+                If IsNumeric(PosBetrag(intGebuehr)) Then dblAktuelleSumme += CDbl(PosBetrag(intGebuehr))
+            ElseIf IsNumeric(PosBetrag(intGebuehr)) Then
                 ' During recalculation the threshold is not asked about again (False). Amounts
                 ' outside the min/max frame are still clamped silently.
                 Betrag_pruefen(intGebuehr, False)    'Höher als Mindestgebühr, niedriger als Höchstgebühr, unterhalb einer Schwelle?
                 Satz_aus_Betrag(intGebuehr)    'wenn ein Satzrahmen vorliegt, wird der Satz verändert.
-                dblAktuelleSumme += CDbl(get_PosBetrag(intGebuehr))
-                dblPauschalenbasis += CDbl(get_PosBetrag(intGebuehr))
+                dblAktuelleSumme += CDbl(PosBetrag(intGebuehr))
+                dblPauschalenbasis += CDbl(PosBetrag(intGebuehr))
                 If bolPauschale_Ermittlungsverfahren Then
                     If intPauschale_Ermittlungsverfahren = 1 Then
                         If InStr(Me(Grundzeile(intGebuehr)), "Ermittl.-Verf.") > 0 Or InStr(Me(Grundzeile(intGebuehr)), "Behörde") > 0 Then
-                            dblAktuelleSumme_Ermittlungsverfahren += CDbl(get_PosBetrag(intGebuehr))
+                            dblAktuelleSumme_Ermittlungsverfahren += CDbl(PosBetrag(intGebuehr))
                         ElseIf intPauschale_Hauptverfahren > 0 Then    '... und für das Hauptverfahren
-                            dblAktuelleSumme_Hauptverfahren += CDbl(get_PosBetrag(intGebuehr))
+                            dblAktuelleSumme_Hauptverfahren += CDbl(PosBetrag(intGebuehr))
                         End If
                     ElseIf intPauschale_Hauptverfahren > 0 Then
-                        dblAktuelleSumme_Hauptverfahren += CDbl(get_PosBetrag(intGebuehr))
+                        dblAktuelleSumme_Hauptverfahren += CDbl(PosBetrag(intGebuehr))
                     End If
                 Else    'Wenn keine Pauschale für das Ermittlungsverfahren gilt, wird kein Betrag vorgehalten.
                     dblAktuelleSumme_Ermittlungsverfahren = 0
@@ -424,7 +430,7 @@ Partial Public Class frmStrafkosten
         ' Only rows that exist both in the fee count and in the grid are included.
         For intGebuehr = 0 To Math.Min(intGebuehrenAnzahl, dgvGebuehren.Rows.Count) - 1
             strText = Me(intGebuehr)
-            objRegelzeile = New clsRegelzeile With {.Betrag = If(IsNumeric(get_PosBetrag(intGebuehr)), CDec(CDbl(get_PosBetrag(intGebuehr))), 0D), .Kennung = dgvGebuehren.Rows(intGebuehr)}
+            objRegelzeile = New clsRegelzeile With {.Betrag = If(IsNumeric(PosBetrag(intGebuehr)), CDec(CDbl(PosBetrag(intGebuehr))), 0D), .Kennung = dgvGebuehren.Rows(intGebuehr)}
             If TypeOf dgvGebuehren.Rows(intGebuehr).Tag Is clsKuerzungszeile Then    'Kürzungszeile
                 objRegelzeile.Art = Regelzeilenart.Kuerzung
                 Dim basis As DataGridViewRow = CType(dgvGebuehren.Rows(intGebuehr).Tag, clsKuerzungszeile).Basis

@@ -316,7 +316,7 @@ Fehler:
         If dblWertGebuehr = 0 Then
             Return True
         Else
-            Me(intAnzahl) = Positionstext(strName, dblSatzNeu, dblSchwelle)
+            Me(intAnzahl) = modSatzrahmen.Positionstext(strName, dblSatzNeu, dblSchwelle)
             PosBetrag(intAnzahl) = Format(dblWertGebuehr, "#,##0.00 €")
             Neu_Rechnen()
             Return True

@@ -509,7 +509,7 @@ Partial Public Class frmStrafkosten
             ' intZeile is captured by the callbacks passed to the dialog.
             Dim intZeile As Integer = intAnzahl
             ' Erhöhungen der Auftraggeberzahl
-            frmPos.Erhoehung_einrichten(Erhoehungsfaehig(txt), bolLesbarerText, Erhoehungen_lesen(intZeile), Function(intAuftraggeber As Integer, dblWert As Double) Erhoehung_rechnen(intZeile, intAuftraggeber, dblWert))
+            frmPos.Erhoehung_einrichten(Erhoehungsfaehig(txt), bolLesbarerText, Erhoehungen_lesen(intZeile), Function(intAuftraggeber As Integer, dblWert As Double) Erhoehung_berechnen(intZeile, intAuftraggeber, dblWert))
             ' Anrechnungen auf die Gebühr
             Dim strHinweis As String = "Anrechnungen erscheinen als Minuszeilen unter der Gebühr."
             Dim bolAnrechnung As Boolean = True

@@ -634,8 +634,8 @@ Partial Public Class frmStrafkosten
         Dim listeKuerzungen As List(Of clsKuerzung)
         Try
             ' Court-appointed defence takes priority over PKH.
-            Dim vg = If(bolPflichtverteidiger, Verguetungsart.Pflichtverteidigung,
-                     If(bolPKH, Verguetungsart.Prozesskostenhilfe, Verguetungsart.Rahmengebuehren))
+            Dim vg = If(bolPflichtverteidiger, Verguetungsart.Pflichtverteidiger,
+                     If(bolPKH, Verguetungsart.PKH, Verguetungsart.Wahlanwalt))
             listeKuerzungen = Kuerzungen_15_3(liste1008,
                                               clsGebuehrentabelle.Laden(
                                                   clsGebuehrentabelle.Pfad(Systemordner(), intRVG)), intRVG, vg)

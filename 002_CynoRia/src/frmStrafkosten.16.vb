@@ -201,9 +201,9 @@ PKHError:
 
     Private Function Teil2_Gebuehren_vorhanden() As Boolean
         Dim i As Integer
-        ' This expects cmbGebuehrenart to hold at least intGebuehrenAnzahl items.
+        ' This expects dgvGebuehren to hold at least intGebuehrenAnzahl rows.
         For i = 0 To intGebuehrenAnzahl - 1
-            If PKH_ausgeschlossen(Me.cmbGebuehrenart.Items(i)) = True Then
+            If PKH_ausgeschlossen(PosText(i)) = True Then
                 Return True
             End If
         Next i
@@ -243,10 +243,10 @@ PKHError:
         ' here.
         Dim bolPKH As Boolean = True
 
-        ' Row i of dgvGebuehren is taken to match item i of cmbGebuehrenart.
+        ' Row i of dgvGebuehren holds the fee text PosText(i).
         For i As Integer = 0 To dgvGebuehren.Rows.Count - 1
-            If PV_ausgeschlossen(Me.cmbGebuehrenart.Items(i)) Then bolPV = False
-            If PKH_ausgeschlossen(Me.cmbGebuehrenart.Items(i)) Then bolPKH = False
+            If PV_ausgeschlossen(PosText(i)) Then bolPV = False
+            If PKH_ausgeschlossen(PosText(i)) Then bolPKH = False
         Next
 
         ' An option that is currently checked always stays enabled, so the active mode can still
@@ -286,11 +286,11 @@ PKHError:
             ' als Bezug wird immer die Zeile der ersten Haupttabelle gesetzt:
             If Ist_Anrechnungszeile(Zeile) = True Then GoTo NaechsteGebuehr
             If Satzgebuehr_neu_berechnen(Zeile) = True Then GoTo NaechsteGebuehr
-            If Ist_Erhoehung(cmbGebuehrenart.Items(Zeile)) = True Then GoTo NaechsteGebuehr
-            If Ist_Bezugsgebuehr(Gebuehrenzeile_suchen(CStr(cmbGebuehrenart.Items(Zeile)))) = True Then
+            If Ist_Erhoehung(PosText(Zeile)) = True Then GoTo NaechsteGebuehr
+            If Ist_Bezugsgebuehr(Gebuehrenzeile_suchen(CStr(PosText(Zeile)))) = True Then
                 Neu_Rechnen()
                 GoTo NaechsteGebuehr
-            ElseIf Ist_Freibetrag(Gebuehrenzeile_suchen(CStr(cmbGebuehrenart.Items(Zeile)))) = True Then
+            ElseIf Ist_Freibetrag(Gebuehrenzeile_suchen(CStr(PosText(Zeile)))) = True Then
                 GoTo NaechsteGebuehr
             End If
             lngZeile = 0
@@ -300,7 +300,7 @@ PKHError:
             ' and the decrement below brings it back to 3. If row 0 matches at once, the loop
             ' never runs and lngZeile stays 0. If no row matches, the index runs past the array
             ' and the error handler reports it.
-            Do Until InStr(cmbGebuehrenart.Items(Zeile), strBezugsgebuehr) > 0
+            Do Until InStr(PosText(Zeile), strBezugsgebuehr) > 0
                 strBezugsgebuehr = CStr(objNeuGebuehren(lngZeile, 0))
                 lngZeile += 1
             Loop
@@ -312,7 +312,7 @@ PKHError:
                     ' In PV mode these codes take the fixed value dblPflichtverteidigerWechsel.
                     ' bolFestwert stops the second If block below from overwriting it with column
                     ' 3.
-                    If InStr(1, cmbGebuehrenart.Items(Zeile), "4141", CompareMethod.Binary) > 0 Or InStr(1, cmbGebuehrenart.Items(Zeile), "5115", CompareMethod.Binary) > 0 Or InStr(1, cmbGebuehrenart.Items(Zeile), "6216", CompareMethod.Binary) > 0 Then
+                    If InStr(1, PosText(Zeile), "4141", CompareMethod.Binary) > 0 Or InStr(1, PosText(Zeile), "5115", CompareMethod.Binary) > 0 Or InStr(1, PosText(Zeile), "6216", CompareMethod.Binary) > 0 Then
                         Call Einstellungsgebuehr_pruefen(strBezugsgebuehr, 2) ' Meldung der Überschreitung
                         PosBetrag(Zeile) = Format(dblPflichtverteidigerWechsel, "#,##0.00 €")
                         bolFestwert = True
@@ -322,21 +322,21 @@ PKHError:
                     End If
                     ' For these codes the rate comes from column 1. Gebuehr_ermitteln_PKH then
                     ' uses the current amount, and its result is read back from dblWertGebuehr.
-                    If InStr(1, cmbGebuehrenart.Items(Zeile), "4142", CompareMethod.Binary) > 0 Or InStr(1, cmbGebuehrenart.Items(Zeile), "5116", CompareMethod.Binary) > 0 Or InStr(1, cmbGebuehrenart.Items(Zeile), "4143", CompareMethod.Binary) > 0 Or InStr(1, cmbGebuehrenart.Items(Zeile), "4144", CompareMethod.Binary) > 0 _
-                    Or InStr(1, cmbGebuehrenart.Items(Zeile), "1000", CompareMethod.Binary) > 0 Then
-                        If InStr(1, cmbGebuehrenart.Items(Zeile), "4142", CompareMethod.Binary) > 0 Then
+                    If InStr(1, PosText(Zeile), "4142", CompareMethod.Binary) > 0 Or InStr(1, PosText(Zeile), "5116", CompareMethod.Binary) > 0 Or InStr(1, PosText(Zeile), "4143", CompareMethod.Binary) > 0 Or InStr(1, PosText(Zeile), "4144", CompareMethod.Binary) > 0 _
+                    Or InStr(1, PosText(Zeile), "1000", CompareMethod.Binary) > 0 Then
+                        If InStr(1, PosText(Zeile), "4142", CompareMethod.Binary) > 0 Then
                             dblGebuehrensatz = objNeuGebuehren(lngZeile, 1)
                         End If
-                        If InStr(1, cmbGebuehrenart.Items(Zeile), "5116", CompareMethod.Binary) > 0 Then
+                        If InStr(1, PosText(Zeile), "5116", CompareMethod.Binary) > 0 Then
                             dblGebuehrensatz = objNeuGebuehren(lngZeile, 1)
                         End If
-                        If InStr(1, cmbGebuehrenart.Items(Zeile), "4143", CompareMethod.Binary) > 0 Then
+                        If InStr(1, PosText(Zeile), "4143", CompareMethod.Binary) > 0 Then
                             dblGebuehrensatz = objNeuGebuehren(lngZeile, 1)
                         End If
-                        If InStr(1, cmbGebuehrenart.Items(Zeile), "4144", CompareMethod.Binary) > 0 Then
+                        If InStr(1, PosText(Zeile), "4144", CompareMethod.Binary) > 0 Then
                             dblGebuehrensatz = objNeuGebuehren(lngZeile, 1)
                         End If
-                        If InStr(1, cmbGebuehrenart.Items(Zeile), "1000", CompareMethod.Binary) > 0 Then
+                        If InStr(1, PosText(Zeile), "1000", CompareMethod.Binary) > 0 Then
                             dblGebuehrensatz = objNeuGebuehren(lngZeile, 1)
                         End If
                         Call Gebuehr_ermitteln_PKH(CDbl(PosBetrag(Zeile)))
@@ -348,26 +348,26 @@ PKHError:
                         PosBetrag(Zeile) = Format(dblWert, "#,##0.00 €")
                     End If
                 Case False ' PV nicht vorhanden oder nicht mehr vorhanden
-                    If InStr(1, cmbGebuehrenart.Items(Zeile), "4141", CompareMethod.Binary) > 0 Or InStr(1, cmbGebuehrenart.Items(Zeile), "5115", CompareMethod.Binary) > 0 Or InStr(1, cmbGebuehrenart.Items(Zeile), "6216", CompareMethod.Binary) > 0 Then
+                    If InStr(1, PosText(Zeile), "4141", CompareMethod.Binary) > 0 Or InStr(1, PosText(Zeile), "5115", CompareMethod.Binary) > 0 Or InStr(1, PosText(Zeile), "6216", CompareMethod.Binary) > 0 Then
                         Call Einstellungsgebuehr_pruefen(strBezugsgebuehr, 2) ' Meldung der Überschreitung
                         ' In the other modes these codes take the middle of the range. For
                         ' example, bounds of 100 and 300 give 200,00 €.
                         PosBetrag(Zeile) = Format((dblUntergrenzeWechsel + dblObergrenzeWechsel) / 2, "#,##0.00 €")
-                    ElseIf InStr(1, cmbGebuehrenart.Items(Zeile), "4142", CompareMethod.Binary) > 0 Or InStr(1, cmbGebuehrenart.Items(Zeile), "5116", CompareMethod.Binary) > 0 Or _
-                    InStr(1, cmbGebuehrenart.Items(Zeile), "4143", CompareMethod.Binary) > 0 Or InStr(1, cmbGebuehrenart.Items(Zeile), "4144", CompareMethod.Binary) > 0 Or InStr(1, cmbGebuehrenart.Items(Zeile), "1000", CompareMethod.Binary) > 0 Then
-                        If InStr(1, cmbGebuehrenart.Items(Zeile), "4142", CompareMethod.Binary) > 0 Then
+                    ElseIf InStr(1, PosText(Zeile), "4142", CompareMethod.Binary) > 0 Or InStr(1, PosText(Zeile), "5116", CompareMethod.Binary) > 0 Or _
+                    InStr(1, PosText(Zeile), "4143", CompareMethod.Binary) > 0 Or InStr(1, PosText(Zeile), "4144", CompareMethod.Binary) > 0 Or InStr(1, PosText(Zeile), "1000", CompareMethod.Binary) > 0 Then
+                        If InStr(1, PosText(Zeile), "4142", CompareMethod.Binary) > 0 Then
                             dblGebuehrensatz = objNeuGebuehren(lngZeile, 1)
                         End If
-                        If InStr(1, cmbGebuehrenart.Items(Zeile), "5116", CompareMethod.Binary) > 0 Then
+                        If InStr(1, PosText(Zeile), "5116", CompareMethod.Binary) > 0 Then
                             dblGebuehrensatz = objNeuGebuehren(lngZeile, 1)
                         End If
-                        If InStr(1, cmbGebuehrenart.Items(Zeile), "4143", CompareMethod.Binary) > 0 Then
+                        If InStr(1, PosText(Zeile), "4143", CompareMethod.Binary) > 0 Then
                             dblGebuehrensatz = objNeuGebuehren(lngZeile, 1)
                         End If
-                        If InStr(1, cmbGebuehrenart.Items(Zeile), "4144", CompareMethod.Binary) > 0 Then
+                        If InStr(1, PosText(Zeile), "4144", CompareMethod.Binary) > 0 Then
                             dblGebuehrensatz = objNeuGebuehren(lngZeile, 1)
                         End If
-                        If InStr(1, cmbGebuehrenart.Items(Zeile), "1000", CompareMethod.Binary) > 0 Then
+                        If InStr(1, PosText(Zeile), "1000", CompareMethod.Binary) > 0 Then
                             dblGebuehrensatz = objNeuGebuehren(lngZeile, 1)
                         End If
                         Call Gebuehr_ermitteln_PKH(CDbl(PosBetrag(Zeile)))

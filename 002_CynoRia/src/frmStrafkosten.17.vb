@@ -3,14 +3,10 @@ Imports System.Runtime.InteropServices
 Partial Public Class frmStrafkosten
     Inherits Form
 
-    <DllImport("user32.dll")>
-    Private Shared Function AllowSetForegroundWindow(ByVal intProzess As Integer) As Boolean
-    End Function
-
     Private Sub ERechnungen_Eintraege_anlegen()
         ' Symbolleiste
         Dim tsb As New ToolStripButton("E-Rechnungen") With {.Name = "ToolStripButtonERechnungen", .Tag = ToolStripButtonRechnung.Tag, .ToolTipText = "Ordner mit den E-Rechnungen (ZUGFeRD-PDF) öffnen", .DisplayStyle = ToolStripItemDisplayStyle.ImageAndText}
-        AddHandler tsb.Click, AddressOf ERechnungen_oeffnen
+        AddHandler tsb.Click, AddressOf ERechnungen_Ordner_oeffnen
         ' The button sits directly after the invoice button and shares its Tag. It has no image of
         ' its own; it is created before Icons_setzen, so a table row with its name can find it.
         ToolStripMain.Items.Insert(ToolStripMain.Items.IndexOf(ToolStripButtonRechnung) + 1, tsb)
@@ -276,6 +272,20 @@ Partial Public Class frmStrafkosten
         Berechnung_Layout()
         Logo_Layout()
         panelAuslagen.Width = PanelBerechnung.Width - 24
+    End Sub
+
+    ''' <summary>
+    ''' Band mit dem gemeinsamen Wert an die neue Breite anpassen
+    ''' </summary>
+    Private Sub SplitContainerMain_SizeChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Band_anpassen()
+    End Sub
+
+    ''' <summary>
+    ''' Rechnungsleiste an die neue Breite anpassen
+    ''' </summary>
+    Private Sub Platzhalter_Layout(ByVal sender As Object, ByVal e As EventArgs)
+        Rechnungsleiste_anpassen()
     End Sub
 
     ' Auslagen berechnen

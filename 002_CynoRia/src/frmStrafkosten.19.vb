@@ -263,7 +263,7 @@ Partial Public Class frmStrafkosten
         ' The explicit Date? cast makes If return a Nullable(Of Date); a bare Nothing would become
         ' Date.MinValue, and HasValue would then be True for an undated advance.
         v.Datum = If(dtpVorschuss_Datum.Checked, dtpVorschuss_Datum.Value.Date, CType(Nothing, Date?))
-        v.Art = If(optVorschuss_Verguetung.Checked, Vorschussart.Verguetung, Vorschussart.Durchlaufend)
+        v.Art = If(optVorschuss_Verguetung.Checked, Vorschussart.Verguetung, Vorschussart.DurchlaufenderPosten)
         ' A pass-through advance keeps whatever UStSatz v already had, either the default or the
         ' earlier value when editing.
         If v.Art = Vorschussart.Verguetung Then v.UStSatz = decUStSatz

@@ -481,10 +481,10 @@ Partial Public Class frmStrafkosten
     End Function
 
     Private Function Quelle_suchen(e As clsAnrechnungseingabe, ByRef intIndex As Integer) As clsRechnungsquelle
-        intIndex = lstAngelegenheiten.FindIndex(Function(a) a.Id = e.AngelegenheitId)
+        intIndex = lstAngelegenheiten.FindIndex(Function(a) a.Id = e.QuelleAngelegenheit)
         ' intIndex is set even when Nothing is returned: -1 for an unknown matter, or the active
         ' index.
-        Return If(intIndex < 0 OrElse intIndex = intAktiveAngelegenheit, Nothing, lstAngelegenheiten(intIndex).Gebuehren.Find(Function(r) r.Schluessel = e.Schluessel))
+        Return If(intIndex < 0 OrElse intIndex = intAktiveAngelegenheit, Nothing, lstAngelegenheiten(intIndex).Gebuehren.Find(Function(r) r.Schluessel = e.QuelleGebuehr))
     End Function
 
     Friend Shared Function Roemisch(n As Integer) As String

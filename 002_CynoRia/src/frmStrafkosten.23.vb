@@ -552,9 +552,9 @@ Partial Public Class frmStrafkosten
         ' The first row that is neither a credit line nor an increase is kept as a fallback. The
         ' first row whose description contains "Verfahrensgebühr" wins.
         For k As Integer = 0 To intGebuehrenAnzahl - 1
-            If Not Ist_Anrechnungszeile(k) AndAlso Not Ist_Erhoehung(gridSpeicher.Rows(k)) Then
+            If Not Ist_Anrechnungszeile(k) AndAlso Not Ist_Erhoehung(PosText(k)) Then
                 If intMarke < 0 Then intMarke = k
-                If gridSpeicher.Rows(k).Cells("beschreibung").Value.Contains("Verfahrensgebühr") Then
+                If PosText(k).Contains("Verfahrensgebühr") Then
                     intMarke = k
                     Exit For
                 End If
@@ -562,7 +562,7 @@ Partial Public Class frmStrafkosten
         Next
         Dim strTitel As String = ""
         If intMarke >= 0 Then
-            Dim strListe As String = Listenname(gridSpeicher.Rows(intMarke))
+            Dim strListe As String = Listenname(PosText(intMarke))
             ' Headings are cached per RVG version and list name, so the tree is searched once per
             ' combination. A miss is cached as "" as well.
             Dim strKey As String = CStr(intRVG) & "|" & strListe

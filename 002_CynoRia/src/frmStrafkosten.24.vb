@@ -151,7 +151,7 @@ Partial Public Class frmStrafkosten
             If Not Ist_Anrechnungszeile(i) Then
                 Dim k As Integer = Gebuehrenzeile_suchen(Me(i))
                 If Ist_Bruttogebuehr(k) Then
-                    dblNetto += CDbl(get_PosBetrag(i))
+                    dblNetto += CDbl(PosBetrag(i))
                     ' Net comes from the row's position amount and gross from column 1 of the fee
                     ' table, so i (grid row) and k (table row) must not be swapped.
                     dblBrutto += CDbl(objNeuGebuehren(k, 1))
@@ -190,7 +190,7 @@ Partial Public Class frmStrafkosten
                 ' Other investigation fees are collected but do not trigger the split.
                 If Ist_Verfahrensgebuehr(Me(i)) Then bolAuslagen = True
                 For z As Integer = i To end_z
-                    lstAuslagen.Add(Tuple.Create(Of String, String, Object)(Me(z), get_PosBetrag(z), dgvGebuehren.Rows(z).Tag))
+                    lstAuslagen.Add(Tuple.Create(Of String, String, Object)(Me(z), PosBetrag(z), dgvGebuehren.Rows(z).Tag))
                 Next z
             ElseIf Ist_Verfahrensgebuehr(Me(i)) Then
                 bolVerfahrensgebuehr = True

@@ -41,7 +41,7 @@ Partial Public Class frmStrafkosten
             For intZeile = 0 To intGebuehrenAnzahl - 1
                 If Not Ist_Anrechnungszeile(intZeile) Then
                     PrintLine(intDateinummer, "optGebuehr" & CStr(intZiel))
-                    PrintLine(intDateinummer, Gebuehr_Text(intZeile))
+                    PrintLine(intDateinummer, PosText(intZeile))
                     PrintLine(intDateinummer, "txtBetrag" & CStr(intZiel))
                     PrintLine(intDateinummer, PosBetrag(intZeile))
 

@@ -247,7 +247,7 @@ Partial Public Class frmStrafkosten
             ' compared with the new rate converted to Decimal. The notice is shown once, however
             ' many entries differ.
             For Each vor In Vorschuesse()
-                If vor.Art = clsVorschuss.Vorschussart.Vorschuss AndAlso
+                If vor.Art = Vorschussart.Verguetung AndAlso
                    vor.UStSatz <> CDec(dblUmsatzsteuersatz) Then
                     bolUSt = True
                 End If

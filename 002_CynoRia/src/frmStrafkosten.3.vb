@@ -18,7 +18,7 @@ Partial Public Class frmStrafkosten
         ' form cannot close it.
         bolAbbruch = False
 
-        objVerzeichnisse.Konstanten_festlegen()
+        Dim bolKonstanten As Boolean = objVerzeichnisse.Konstanten_festlegen()
 
 
         '0.00 Setup
@@ -89,7 +89,7 @@ Partial Public Class frmStrafkosten
 
         ' The window size is applied only once; later loads keep the size the user has set.
         If bolFensterGesetzt = False Then
-            Fenstergroesse_setzen(Me)
+            Formular.Fenstergroesse_setzen(Me)
             bolFensterGesetzt = True
         End If
 

@@ -139,7 +139,7 @@ Partial Public Class frmStrafkosten
         ' Fehler and only shows a message.
         On Error GoTo Fehler
 
-        If Not objErweiterteEinstellungen.Item("RVG_" & _
+        If Not objErweiterteEinstellungen("RVG_" & _
         intRVG & "\" & "Straf_Ordner.txt") = "" Then
 
             intVersatz = 1
@@ -149,7 +149,7 @@ Partial Public Class frmStrafkosten
 
             Dim intFreeFile As Integer = FreeFile()
 
-            FileOpen(intFreeFile, objErweiterteEinstellungen.Item("RVG_" & intRVG & _
+            FileOpen(intFreeFile, objErweiterteEinstellungen("RVG_" & intRVG & _
             "\" & "Straf_Ordner.txt"), OpenMode.Input)
 
             Do Until EOF(intFreeFile)
@@ -562,7 +562,7 @@ Fehler:
                 Dim ndKnoten_sub = Knoten_mit_Gebuehr_suchen(ndKnoten.Nodes, strName)
                 If ndKnoten_sub IsNot Nothing Then Return ndKnoten_sub
             Else
-                Dim strDateipfad As String = objGrundeinstellungen.Item("RVG_" & intRVG & "\" & ndKnoten.Name & ".txt")
+                Dim strDateipfad As String = objGrundeinstellungen("RVG_" & intRVG & "\" & ndKnoten.Name & ".txt")
                 If strDateipfad <> "" AndAlso File.Exists(strDateipfad) Then
                     Try
                         ' Encoding.Default is the system ANSI code page on .NET Framework; the

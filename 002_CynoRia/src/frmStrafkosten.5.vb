@@ -82,7 +82,7 @@ Partial Public Class frmStrafkosten
 
         ' An empty setting means the file for this key is missing, so loading stops before opening
         ' any file.
-        If objSettings.Einstellung("RVG_" & intRVG & "\" & Key & ".txt") = "" Then
+        If objSettings("RVG_" & intRVG & "\" & Key & ".txt") = "" Then
             MsgBox("Die Systemdatei " & Key & ".txt wurde entfernt. Bitte korrigieren Sie dies.", MsgBoxStyle.Critical, "QuanoBex RVG premium")
             Exit Sub
         End If
@@ -94,7 +94,7 @@ Partial Public Class frmStrafkosten
         With lvAuswahl2
             .Items.Clear()
 
-            FileOpen(intDateinummer, objSettings.Einstellung("RVG_" & intRVG & "\" & Key & ".txt"), OpenMode.Input)
+            FileOpen(intDateinummer, objSettings("RVG_" & intRVG & "\" & Key & ".txt"), OpenMode.Input)
 
             Do While Not EOF(intDateinummer)
                 strNeu = LineInput(intDateinummer)
@@ -139,7 +139,7 @@ Fehlermeldung:
 
                 ' Gebührentexte einmalig einlesen (statt pro Eigenschaft je Zeile neu).
                 Dim dicGebuehren As New Dictionary(Of String, String())
-                Dim strSystemdatei As String = (New clsGrundeinstellungen()).Einstellung("RVG_" & intRVG & "\gebuehren.txt")
+                Dim strSystemdatei As String = (New clsGrundeinstellungen())("RVG_" & intRVG & "\gebuehren.txt")
                 If strSystemdatei <> "" Then
                     For Each strZeile In File.ReadAllLines(strSystemdatei, UTF8)
                         Dim strF() As String = strZeile.Split(";"c)
@@ -210,6 +210,13 @@ Fehlermeldung:
         ' headings.
         Return item IsNot Nothing AndAlso TypeOf item.Tag Is String AndAlso CStr(item.Tag) = GRUPPENKOPF
     End Function
+
+    ''' <summary>
+    ''' Die selbst gezeichnete Gebührenliste folgt der gewählten Vergütungsart.
+    ''' </summary>
+    Private Sub Vergütungsart_geändert(sender As Object, e As EventArgs)
+        lvAuswahl2.Invalidate()
+    End Sub
 
     Private Sub Gebuehrenliste_einrichten()
         ' Beschreibung: ListView als Gebührenliste konfigurieren – gemischte Ansicht aus Gruppenkopf und Gebühr: Details-Ansicht, Kopfzeile aus, Zeilenhöhe über die ImageList, Änderung der Vergütungsart überwachen.
@@ -478,7 +485,7 @@ Fehlermeldung:
             ' Nach schlüssiger Auswahl Angelegenheit einfügen
             If blnVorhandeneGebuehren Then Angelegenheit_hinzufuegen()
             Dim dblHebegebuehr As Double = frmHeben.Gebuehr
-            Gebuehr_schreiben(dblHebegebuehr, dblHebegebuehr, dblHebegebuehr, 0, Positionstext(strName, frmHeben.Betrag, frmHeben.Datum), 1, -1)
+            Gebuehr_schreiben(dblHebegebuehr, dblHebegebuehr, dblHebegebuehr, 0, modHebegebuehr.Positionstext(strName, frmHeben.Betrag, frmHeben.Datum), 1, -1)
         End Using
 
         ' Titel setzen

@@ -14,7 +14,7 @@ Partial Public Class frmStrafkosten
         Dim strBezug As String, strBezug2 As String
         Dim i As Integer, intBezugAlt As Integer, intBezugNeu As Integer
         For i = 0 To intGebuehrenAnzahl - 1
-            intBezugAlt = Gebuehrenzeile_suchen(Gebuehr(i))
+            intBezugAlt = Gebuehrenzeile_suchen(PosText(i))
             If Ist_Bezugsgebuehr(intBezugAlt) Then
                 strBezug = CStr(objNeuGebuehren(intBezugAlt, 1))
                 ' A negative result means the reference fee is no longer in the invoice.
@@ -29,7 +29,7 @@ Partial Public Class frmStrafkosten
                     End If
                 ElseIf PosBetrag(i) <> Format(0, "#,##0.00 €") Then
                     PosBetrag(i) = Format(0, "#,##0.00 €")
-                    MsgBox("Die Gebühr '" & Gebuehr(i) & "' entsteht in Höhe der Gebühr Nr. " & strBezug & " VV, " & _
+                    MsgBox("Die Gebühr '" & PosText(i) & "' entsteht in Höhe der Gebühr Nr. " & strBezug & " VV, " & _
                       "die nicht mehr in der Rechnung enthalten ist." & vbNewLine & _
                       "Ihr Betrag wurde auf 0,00 € gesetzt.",
                       vbInformation, "QuanoBex: Gebühr in Höhe einer anderen Gebühr")
@@ -62,7 +62,7 @@ Partial Public Class frmStrafkosten
             ' Offsetting rows are never converted.
             If Ist_Anrechnungszeile(i) Then
             Else
-                Dim intBrutto As Integer = Gebuehrenzeile_suchen(Gebuehr(i))
+                Dim intBrutto As Integer = Gebuehrenzeile_suchen(PosText(i))
                 If Ist_Bruttogebuehr(intBrutto) Then
                     ' The net value is always stored, whether or not VAT applies.
                     ' Umsatzsteuer_ermitteln adds the difference back only when VAT is charged.
@@ -131,7 +131,7 @@ Partial Public Class frmStrafkosten
             For i = 0 To intGebuehrenAnzahl - 1
                 If Ist_Anrechnungszeile(i) Then
                 Else
-                    UStNummer = Gebuehrenzeile_suchen(Gebuehr(i))
+                    UStNummer = Gebuehrenzeile_suchen(PosText(i))
                     If Ist_Bruttogebuehr(UStNummer) Then
                         dblNetto += CDbl(PosBetrag(i))
                         dblBrutto += CDbl(objNeuGebuehren(UStNummer, 1))
@@ -179,7 +179,7 @@ Partial Public Class frmStrafkosten
                         lstRegelNeu = Listenregel(Abschnitt_suchen(ItemText, intRVG))
                         For i As Integer = 0 To intGebuehrenAnzahl - 1
                             If Not Ist_Anrechnungszeile(i) Then
-                                Dim strGebuehr As String = Gebuehr(i)
+                                Dim strGebuehr As String = PosText(i)
                                 If InStr(1, strGebuehr, "Verfahrensgebühr") <> 0 Then
                                     Dim strNummerAlt As String = VV_Nummer(strGebuehr)
                                     If strNummerAlt <> "4141" AndAlso strNummerAlt <> "5115" AndAlso strNummerAlt <> "6216" Then
@@ -224,13 +224,13 @@ Partial Public Class frmStrafkosten
         Dim bolTeil2 As Boolean, bolNachModernisierung As Boolean, bolEinigungsRahmen As Boolean
         ' Any 2500 already in the grid blocks every further fee.
         For i = 0 To Me.dgvGebuehren.Rows.Count - 1
-            strNummer = VV_Nummer(Gebuehr(i))
+            strNummer = VV_Nummer(PosText(i))
             If strNummer = "2500" Then
                 MsgBox("Neben der Beratungshilfegebühr Nr. 2500 VV können keine weiteren Gebühren abgerechnet werden.", _
                     vbInformation, "QuanoBex: Gebührenauswahl")
                 Return False
             End If
-            If VV_Teil(Gebuehr(i)) = 2 Then
+            If VV_Teil(PosText(i)) = 2 Then
                 bolTeil2 = True
                 If strNummer = "2508" Then
                     bolNachModernisierung = True
@@ -252,7 +252,7 @@ Partial Public Class frmStrafkosten
             Return True
         ElseIf Ist_Beratungshilfe_2501_bis_2507(strNeu) And bolNachModernisierung And Not bolEinigungsRahmen Then
             For i = 0 To Me.dgvGebuehren.Rows.Count - 1
-                If Ist_Beratungshilfe_2501_bis_2507(VV_Nummer(Gebuehr(i))) Then
+                If Ist_Beratungshilfe_2501_bis_2507(VV_Nummer(PosText(i))) Then
                     Exit For
                 End If
             Next i

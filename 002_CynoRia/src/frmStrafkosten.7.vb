@@ -109,13 +109,6 @@ Partial Public Class frmStrafkosten
     End Function
 
     ''' <summary>
-    ''' Hinweis, wenn neben einer Vergütungsvereinbarung Gebühren in der Liste stehen.
-    ''' </summary>
-    Private Const HINWEIS_GEBUEHREN_NEBEN_VEREINBARUNG As String =
-        "In dieser Angelegenheit stehen Gebühren neben einer Vergütungsvereinbarung." & vbCrLf &
-        "Die Gebühren werden nicht berechnet und nicht gespeichert; es gilt die Vereinbarung."
-
-    ''' <summary>
     ''' Weist darauf hin, dass neben einer Vergütungsvereinbarung Gebühren eingetragen sind,
     ''' sofern vorher noch keine Vereinbarungssumme bestand.
     ''' </summary>

@@ -49,7 +49,7 @@ Partial Public Class frmStrafkosten
                 ' A zero result leaves the row as it was, and it is not counted.
                 If dblWertGebuehr = 0 Then Continue For
                 ' Gebührentext anpassen
-                PosText(i) = Positionstext(strName, intBetrag, dblGebuehr)
+                PosText(i) = modSatzrahmen.Positionstext(strName, intBetrag, dblGebuehr)
                 PosBetrag(i) = Format(dblWertGebuehr, "#,##0.00 €")
                 intAnzahl += 1
             End If
@@ -252,7 +252,7 @@ Partial Public Class frmStrafkosten
             ' intGebuehrenAnzahl.
             Dim intIst As Integer = intGebuehrenAnzahl
             Gebuehr_schreiben(dblWertGebuehr, dblWertGebuehr, dblWertGebuehr, CDbl(objNeuGebuehren(i, 4)),
-                             Positionstext(ItemText, dblGebuehrensatz, dblFaktor), 1)
+                             modSatzrahmen.Positionstext(ItemText, dblGebuehrensatz, dblFaktor), 1)
             If bolGemeinsamenWertVorschlagen AndAlso intGebuehrenAnzahl > intIst Then
                 Gemeinsamer_Wert_setzen(dblWert)
             End If

@@ -1152,5 +1152,21 @@ Friend Module modDesign
 
 #End Region
 
+#Region "Textmaße"
+
+    ''' <summary>
+    ''' Größe eines Textes in dieser Schrift (Bemaßung), z.B. für Spaltenbreiten
+    ''' </summary>
+    ''' <param name="fnt">Schrift</param>
+    ''' <param name="strText">Mustertext</param>
+    <System.Runtime.CompilerServices.Extension>
+    Friend Function Str_Bm(fnt As Font, strText As String) As Size
+
+        Return TextRenderer.MeasureText(strText, fnt)
+
+    End Function
+
+#End Region
+
 
 End Module

@@ -564,7 +564,7 @@ Module modPKHAntrag
       Dim dgv As DataGridViewRow = DirectCast(vo.Kennung, DataGridViewRow)
       Dim a As New clsAntragszeile With {.Betrag49 = vo.Betrag, .Regel13 = vo.Regelbetrag}
       Positionstext_zerlegen(f(dgv.Index), a)
-      If vo.Art = Regelzeilenart.Blank AndAlso vo.Wert > 0 Then a.Wert = vo.Wert
+      If vo.Art = Regelzeilenart.Gebuehr AndAlso vo.Wert > 0 Then a.Wert = vo.Wert
       If vo.Art = Regelzeilenart.Erhoehung AndAlso vo.Teilwert > 0 Then a.Wert = vo.Teilwert
 
       lst.Add(a)

@@ -19,6 +19,8 @@ Module modRechnungerstellen
     Private strVorschussHinweis As String = ""
     Private ReadOnly lstVorschussAusgabe As New List(Of clsVorschuss) ' als Vorschusszahlung ausgewiesene Rechnungen für die ZugferdListe
     Private ReadOnly lstUeberschriften As New List(Of String) ' Überschriften der Angelegenheiten im Rechnungstext
+    Friend ZugferdDaten As ZugferdRechnungsdaten ' E-Rechnungsdaten des letzten Laufs, für EPdfErzeugen
+    Friend ZugferdListe As ZugferdPositionsListe ' E-Rechnungspositionen des letzten Laufs, für EPdfErzeugen
 
     ''' <summary>
     ''' entfernt ggf. vorhandene Begründungs-Sektions aus einem Begründungstext (zum Zweck der Wiederholung bei jeder Angelegenheit, s. #137)
@@ -738,7 +740,7 @@ End Sub
             ' Gebührenpositionen
             Dim dblBetrag As Decimal
             For i = 0 To intGebuehrenAnzahl - 1
-                strGebuehrenK = frmStrafkosten.Item(i)
+                strGebuehrenK = frmStrafkosten.PosText(i)
                 strGebuehrenPos = frmStrafkosten.PosBetrag(i)
 
                 bolErhoehung = modErhoehung1008.Ist_Erhoehung(strGebuehrenK)
@@ -1116,6 +1118,27 @@ End Sub
     End Sub
 
     ''' <summary>für den Dateinamen: vorbereiten von Nachname/Vorname</summary>
+    ''' <summary>
+    ''' Vorschlag eines Dateinamens aus Name und Rechnungsnummer, z.B. "Müller_Anna_12-2025.lsr"
+    ''' </summary>
+    ''' <param name="strBasis">Name des Käufers oder der Parteien</param>
+    ''' <param name="strRechnungsnr">Rechnungsnummer, darf leer sein</param>
+    ''' <param name="strEndung">Dateiendung mit Punkt</param>
+    Friend Function Dateiname_bilden(ByVal strBasis As String, ByVal strRechnungsnr As String, ByVal strEndung As String) As String
+
+        Dim lstTeile As New List(Of String)
+        For Each s As String In {If(strBasis, "").Trim, If(strRechnungsnr, "").Trim}
+            If s <> "" Then lstTeile.Add(s)
+        Next
+        Dim strName As String = If(lstTeile.Count = 0, "Rechnung", String.Join("_", lstTeile))
+        ' Zeichen, die in Dateinamen nicht erlaubt sind (z.B. "/" in "12/2025"), werden zu "_".
+        For Each c As Char In IO.Path.GetInvalidFileNameChars
+            strName = strName.Replace(c, "_"c)
+        Next
+        Return strName & strEndung
+
+    End Function
+
     Friend Function KaeuferFuerDateiname(ByVal nachname As String, ByVal vorname As String) As String
 
         ' Nothing is treated as empty.

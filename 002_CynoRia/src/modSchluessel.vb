@@ -132,4 +132,11 @@ Fehler:
         FileClose(shtDateiNummer)
         Exit Sub
     End Sub
+
+    ''' <summary>
+    ''' Verbleibende Testaufrufe aus der fünften Zeile der Lizenzdatei; 0, wenn die Zeile die Prüfung nicht besteht
+    ''' </summary>
+    Public Function Testaufrufe_lesen(ByVal strZeile As String) As Integer
+        Throw New NotImplementedException("[4/10]")
+    End Function
 End Module

@@ -125,7 +125,7 @@ End Class
 Public Module modVorschuss
     Public Function Vorschuesse_abrechnen(lstVorschuesse As IEnumerable(Of clsVorschuss), decGesamtbetrag As Decimal) As clsVorschussabrechnung
         Dim v As New clsVorschussabrechnung With {.Gesamtbetrag = decGesamtbetrag}
-        For Each Vorschuss In lstVorschuesse
+        For Each Vorschuss As clsVorschuss In lstVorschuesse
             v.Summe += Vorschuss.Brutto
             If Vorschuss.Art = Vorschussart.Verguetung Then
                 v.SummeVerguetung += Vorschuss.Brutto

@@ -810,4 +810,11 @@ err_OO:
 
     End Function
 
+    ''' <summary>
+    ''' Das fertige Dokument als PDF ausgeben und die E-Rechnung (ZUGFeRD) daraus erstellen
+    ''' </summary>
+    Friend Sub EPdfErzeugen(ByVal doc As Object, ByVal oServiceManager As Object, ByVal bolLibreOffice As Boolean)
+        Throw New NotImplementedException("[9/10]")
+    End Sub
+
 End Module
