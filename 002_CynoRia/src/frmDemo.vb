@@ -36,6 +36,7 @@ Friend Class frmDemo
             ' counter display.
             If strRegistrierung = strSchluessel Then
                 frmStrafkosten.Show()
+                Me.DialogResult = DialogResult.OK
                 Me.Close()
                 Exit Sub
             Else
@@ -122,6 +123,7 @@ Friend Class frmDemo
 	
 	Private Sub cmdStart_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdStart.Click
 		frmStrafkosten.Show()
+        Me.DialogResult = DialogResult.OK
         Me.Dispose()
 	End Sub
 	

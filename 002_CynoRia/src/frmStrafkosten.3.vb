@@ -23,7 +23,9 @@ Partial Public Class frmStrafkosten
 
         '0.00 Setup
         If bolProgrammstart = True Then
-            My.Forms.frmDemo.ShowDialog(Me)
+            ' Only a licence or the start of the trial lets the program go on; any other way out
+            ' of frmDemo ends it here.
+            If My.Forms.frmDemo.ShowDialog(Me) <> DialogResult.OK Then bolAbbruch = True : Me.Close() : Return
             bolProgrammstart = False
         End If
 
