@@ -1,7 +1,8 @@
 #!/usr/bin/env bash
 # Startet CynoRia (ohne Argument) oder mit "zeit" ZalsaZo unter Mono, mit dem mitgelieferten Datensatz.
-# Der Datensatz wird einmal nach $QUANOBEX_DOKUMENTE (Vorgabe: ~/QuanoBex-Dokumente) kopiert;
-# der Registry-Wert "Common Documents" (Mono: /etc/mono/registry) zeigt beide Programme dorthin.
+# Der Datensatz wird einmal nach $QUANOBEX_DOKUMENTE (Vorgabe: ~/QuanoBex-Dokumente) kopiert.
+# Der Registry-Wert "Common Documents" zeigt beide Programme dorthin; Mono hält die Registry dafür
+# im Ordner $MONO_REGISTRY_PATH neben den Daten.
 set -euo pipefail
 wurzel=$(cd "$(dirname "$0")" && pwd)
 dokumente=${QUANOBEX_DOKUMENTE:-$HOME/QuanoBex-Dokumente}
@@ -9,7 +10,8 @@ if [ ! -d "$dokumente/QuanoBexData" ]; then
   mkdir -p "$dokumente"
   cp -r "$wurzel/002_CynoRia/data/QuanoBexData" "$dokumente/"
 fi
-schluessel="${MONO_REGISTRY_LM:-/etc/mono/registry/LocalMachine}/software/microsoft/windows/currentversion/explorer/shell folders"
+export MONO_REGISTRY_PATH="$dokumente/Registry"
+schluessel="$MONO_REGISTRY_PATH/LocalMachine/software/microsoft/windows/currentversion/explorer/shell folders"
 mkdir -p "$schluessel"
 printf '<values>\n<value name="Common Documents"\ntype="string">%s</value>\n</values>\n' "$dokumente" > "$schluessel/values.xml"
 export MONO_IOMAP=all LANG=de_DE.UTF-8
