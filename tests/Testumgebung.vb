@@ -1,0 +1,171 @@
+Imports System.Collections.Concurrent
+Imports System.IO
+Imports System.Threading
+Imports Microsoft.Win32
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Umgebung der Tests, die das Programm so zusammensetzen, wie es läuft: eine Kopie des  _
+''' mitgelieferten Datensatzes hinter dem Registry-Wert "Common Documents", ein eigener  _
+''' Oberflächen-Thread, und die Bedienung der Meldungen und Dialoge, die ein Test öffnet.
+''' Die Lizenzprüfung bleibt bestehen: das Hauptfenster wird erst hinter ihr geöffnet.
+''' </summary>
+Friend NotInheritable Class Testumgebung
+
+    Friend Shared ReadOnly Property Dokumente As String
+    Friend Shared ReadOnly Property Wurzel As String
+
+    ''' <summary>
+    ''' Texte der Meldungen (MsgBox), die seit dem letzten Leeren erschienen sind
+    ''' </summary>
+    Friend Shared ReadOnly Meldungen As New List(Of String)
+    ''' <summary>
+    ''' Antworten auf die nächsten Meldungen; ist die Schlange leer, wird mit OK bzw. Ja geantwortet.
+    ''' </summary>
+    Friend Shared ReadOnly Antworten As New Queue(Of DialogResult)
+
+    Private Shared ReadOnly lstBediener As New List(Of Func(Of Form, Boolean))
+    Private Shared ReadOnly queAuftraege As New BlockingCollection(Of Action)
+    Private Shared ReadOnly thrOberflaeche As Thread
+
+    Shared Sub New()
+        Dim strOrdner As String = Path.GetDirectoryName(New Uri(GetType(Testumgebung).Assembly.CodeBase).LocalPath)
+        Do Until Directory.Exists(Path.Combine(strOrdner, "002_CynoRia"))
+            strOrdner = Path.GetDirectoryName(strOrdner)
+        Loop
+        _Wurzel = strOrdner
+        _Dokumente = Path.Combine(Path.GetTempPath(), "QuanoBexTests_" & Guid.NewGuid.ToString("N"))
+        Daten_zuruecksetzen()
+
+        ' Wie start.sh: Mono hält die Registry im Ordner MONO_REGISTRY_PATH.
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(_Dokumente, "Registry"))
+        Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders")
+            key.SetValue("Common Documents", _Dokumente)
+        End Using
+
+        thrOberflaeche = New Thread(AddressOf Schleife) With {.IsBackground = True, .Name = "Oberfläche"}
+        thrOberflaeche.SetApartmentState(ApartmentState.STA)
+        thrOberflaeche.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Den Datensatz neu aus dem Repository kopieren (Registry-Ordner bleibt)
+    ''' </summary>
+    Friend Shared Sub Daten_zuruecksetzen()
+        Dim strDaten As String = Path.Combine(_Dokumente, "QuanoBexData")
+        If Directory.Exists(strDaten) Then Directory.Delete(strDaten, True)
+        Kopieren(Path.Combine(_Wurzel, "002_CynoRia", "data", "QuanoBexData"), strDaten)
+    End Sub
+
+    Private Shared Sub Kopieren(strVon As String, strNach As String)
+        Directory.CreateDirectory(strNach)
+        For Each strDatei As String In Directory.GetFiles(strVon)
+            File.Copy(strDatei, Path.Combine(strNach, Path.GetFileName(strDatei)))
+        Next
+        For Each strUnter As String In Directory.GetDirectories(strVon)
+            Kopieren(strUnter, Path.Combine(strNach, Path.GetFileName(strUnter)))
+        Next
+    End Sub
+
+    Friend Shared Function Systemdatei(strName As String) As String
+        Return Path.Combine(_Dokumente, "QuanoBexData", "QuanoBex-RVGpremium", "System", strName)
+    End Function
+
+    Private Shared Sub Schleife()
+        AddHandler Application.Idle, AddressOf Leerlauf
+        For Each a As Action In queAuftraege.GetConsumingEnumerable
+            a.Invoke()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Führt den Test-Schritt auf dem Oberflächen-Thread aus und gibt seine Ausnahme weiter.
+    ''' </summary>
+    Friend Shared Sub Ausfuehren(a As Action)
+        Dim ex As Exception = Nothing
+        Using fertig As New ManualResetEventSlim
+            queAuftraege.Add(Sub()
+                                 Try
+                                     a.Invoke()
+                                     Application.DoEvents()
+                                 Catch e As Exception
+                                     ex = e
+                                 Finally
+                                     lstBediener.Clear()
+                                     fertig.Set()
+                                 End Try
+                             End Sub)
+            If Not fertig.Wait(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("Der Test-Schritt ist nicht fertig geworden.")
+        End Using
+        If ex IsNot Nothing Then Throw New Exception(ex.Message, ex)
+    End Sub
+
+    ''' <summary>
+    ''' Bedient den nächsten Dialog des Typs T, sobald er aufgeht (wie ein Anwender).
+    ''' </summary>
+    Friend Shared Sub Bedienen(Of T As Form)(a As Action(Of T))
+        lstBediener.Add(Function(f As Form)
+                            If Not TypeOf f Is T OrElse Not f.Visible Then Return False
+                            a.Invoke(DirectCast(f, T))
+                            Return True
+                        End Function)
+    End Sub
+
+    Private Shared Sub Leerlauf(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If f.GetType.Name = "MessageBoxForm" Then
+                If Not f.Visible Then Continue For
+                Dim fld = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Meldungen.Add(CStr(fld?.GetValue(f)))
+                f.DialogResult = If(Antworten.Count > 0, Antworten.Dequeue, Meldung_Vorgabe(f))
+            Else
+                For Each b In lstBediener.ToList
+                    If b.Invoke(f) Then lstBediener.Remove(b) : Exit For
+                Next
+            End If
+        Next
+    End Sub
+
+    Private Shared Function Meldung_Vorgabe(f As Form) As DialogResult
+        Dim fld = f.GetType.GetField("msgbox_buttons", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim btn As MessageBoxButtons = If(fld Is Nothing, MessageBoxButtons.OK, CType(fld.GetValue(f), MessageBoxButtons))
+        Select Case btn
+            Case MessageBoxButtons.YesNo, MessageBoxButtons.YesNoCancel
+                Return DialogResult.Yes
+            Case Else
+                Return DialogResult.OK
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' Öffnet das Hauptfenster wie der Programmstart, hinter der Lizenzprüfung (frmDemo).
+    ''' </summary>
+    Friend Shared Function Hauptfenster_oeffnen() As frmStrafkosten
+        Global.CynoRia.My.MyProject.Forms.frmStrafkosten = Nothing
+        ' Der Zähler ist modulweit; das Programm legt das Hauptfenster nur einmal an.
+        modVariablen.intGebuehrenAnzahl = 0
+        Dim frm As frmStrafkosten = Global.CynoRia.My.MyProject.Forms.frmStrafkosten
+        ' Hinter der Lizenzprüfung; die Befehlszeile des Testprozesses ist keine Rechnungsdatei.
+        For Each strFeld As String In {"bolProgrammstart", "bolProgrammstart2"}
+            GetType(frmStrafkosten).GetField(strFeld, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, False)
+        Next
+        frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    ''' <summary>
+    ''' Ein privates Element des Hauptfensters aufrufen, wie es ein Ereignis des Fensters tut
+    ''' </summary>
+    Friend Shared Function Aufrufen(frm As Object, strName As String, ParamArray args() As Object) As Object
+        Dim mi = frm.GetType.GetMethod(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static)
+        Return mi.Invoke(frm, args)
+    End Function
+
+    Friend Shared Function Feld(Of T)(frm As Object, strName As String) As T
+        Dim fi = frm.GetType.GetField(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
+        Return CType(fi.GetValue(frm), T)
+    End Function
+
+End Class
