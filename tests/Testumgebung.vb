@@ -98,7 +98,7 @@ Friend NotInheritable Class Testumgebung
                              End Sub)
             If Not fertig.Wait(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("Der Test-Schritt ist nicht fertig geworden.")
         End Using
-        If ex IsNot Nothing Then Throw New Exception(ex.Message, ex)
+        If ex IsNot Nothing Then Throw New Exception(If(ex.InnerException, ex).ToString & vbLf & "Meldungen: " & String.Join(" | ", Meldungen), ex)
     End Sub
 
     ''' <summary>
@@ -138,21 +138,29 @@ Friend NotInheritable Class Testumgebung
         End Select
     End Function
 
+    Private Shared frmHaupt As frmStrafkosten
+
     ''' <summary>
-    ''' Öffnet das Hauptfenster wie der Programmstart, hinter der Lizenzprüfung (frmDemo).
+    ''' Das Hauptfenster, wie es nach dem Programmstart hinter der Lizenzprüfung (frmDemo) steht,  _
+    ''' mit einer neuen Rechnung ("Neu"). Wie im Programm wird es einmal angelegt.
     ''' </summary>
     Friend Shared Function Hauptfenster_oeffnen() As frmStrafkosten
-        Global.CynoRia.My.MyProject.Forms.frmStrafkosten = Nothing
-        ' Der Zähler ist modulweit; das Programm legt das Hauptfenster nur einmal an.
-        modVariablen.intGebuehrenAnzahl = 0
-        Dim frm As frmStrafkosten = Global.CynoRia.My.MyProject.Forms.frmStrafkosten
-        ' Hinter der Lizenzprüfung; die Befehlszeile des Testprozesses ist keine Rechnungsdatei.
-        For Each strFeld As String In {"bolProgrammstart", "bolProgrammstart2"}
-            GetType(frmStrafkosten).GetField(strFeld, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, False)
-        Next
-        frm.Show()
+        Meldungen.Clear()
+        Antworten.Clear()
+        If frmHaupt Is Nothing OrElse frmHaupt.IsDisposed Then
+            frmHaupt = Global.CynoRia.My.MyProject.Forms.frmStrafkosten
+            ' Hinter der Lizenzprüfung; die Befehlszeile des Testprozesses ist keine Rechnungsdatei.
+            For Each strFeld As String In {"bolProgrammstart", "bolProgrammstart2"}
+                GetType(frmStrafkosten).GetField(strFeld, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frmHaupt, False)
+            Next
+            frmHaupt.Show()
+        Else
+            frmHaupt.ToolStripButtonNeu.PerformClick()
+        End If
         Application.DoEvents()
-        Return frm
+        IO.File.AppendAllText("/tmp/neu.log", "NEU: " & String.Join(" | ", Meldungen) & vbLf)
+        Meldungen.Clear()
+        Return frmHaupt
     End Function
 
     ''' <summary>

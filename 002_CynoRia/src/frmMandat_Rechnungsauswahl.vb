@@ -20,6 +20,7 @@ Public Class frmMandat_Rechnungsauswahl
       Me.Hide()
       frmStrafkosten.ToolStripMenuItemVorschau.PerformClick()
     End If
+    Me.DialogResult = System.Windows.Forms.DialogResult.OK
     Call Me.Dispose()
 
   End Sub

@@ -392,7 +392,7 @@ Partial Public Class frmStrafkosten
         ' non-crediting row from part 4, 5 or 6 decides; otherwise the result is False.
         For lngZeile As Integer = 0 To Math.Min(intGebuehrenAnzahl, dgvGebuehren.Rows.Count) - 1
             If Not Ist_Anrechnungszeile(lngZeile) Then
-                Select Case VV_Teil(CStr(dgvGebuehren("Gebuehrennr", lngZeile).Value))
+                Select Case VV_Teil(PosText(lngZeile))
                     Case 4, 5, 6
                         Return True
                 End Select

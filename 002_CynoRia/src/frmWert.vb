@@ -135,6 +135,8 @@ Public Class frmWert
                     Begruendung_ergaenzen("Die Gebühr Nr. " & intGebuehrennummer)
             End Select
 
+            ' Mono gibt das Hauptfenster nur frei, wenn der Dialog mit einem Ergebnis endet.
+            Me.DialogResult = DialogResult.OK
             Me.Dispose()
 
         End If
@@ -164,6 +166,7 @@ Public Class frmWert
 
         ' -1 marks a cancelled dialog.
         dblWert = -1
+        Me.DialogResult = DialogResult.Cancel
         Me.Dispose()
 
     End Sub
