@@ -96,7 +96,15 @@ Friend NotInheritable Class Testumgebung
                                      fertig.Set()
                                  End Try
                              End Sub)
-            If Not fertig.Wait(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("Der Test-Schritt ist nicht fertig geworden.")
+            If Not fertig.Wait(TimeSpan.FromSeconds(60)) Then
+                ' Offene Dialoge schließen, damit der Oberflächen-Thread für die nächsten Tests frei wird
+                Dim lstOffen = Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot frmHaupt).ToList
+                For Each f As Form In lstOffen
+                    f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                Next
+                fertig.Wait(TimeSpan.FromSeconds(10))
+                Throw New TimeoutException("Der Test-Schritt ist nicht fertig geworden; offen: " & String.Join(", ", lstOffen.Select(Function(f) f.Text)) & vbLf & "Meldungen: " & String.Join(" | ", Meldungen))
+            End If
         End Using
         If ex IsNot Nothing Then Throw New Exception(If(ex.InnerException, ex).ToString & vbLf & "Meldungen: " & String.Join(" | ", Meldungen), ex)
     End Sub
@@ -107,7 +115,14 @@ Friend NotInheritable Class Testumgebung
     Friend Shared Sub Bedienen(Of T As Form)(a As Action(Of T))
         lstBediener.Add(Function(f As Form)
                             If Not TypeOf f Is T OrElse Not f.Visible Then Return False
-                            a.Invoke(DirectCast(f, T))
+                            ' Erst nach den Ereignissen des Öffnens (Shown) bedienen
+                            f.BeginInvoke(New MethodInvoker(Sub()
+                                                                Try
+                                                                    a.Invoke(DirectCast(f, T))
+                                                                Catch ex As Exception
+                                                                    Meldungen.Add("Bedienung von " & f.Text & ": " & ex.ToString)
+                                                                End Try
+                                                            End Sub))
                             Return True
                         End Function)
     End Sub
