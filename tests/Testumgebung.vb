@@ -38,6 +38,8 @@ Friend NotInheritable Class Testumgebung
         _Dokumente = Path.Combine(Path.GetTempPath(), "QuanoBexTests_" & Guid.NewGuid.ToString("N"))
         Daten_zuruecksetzen()
 
+        ' Einsteiger.txt (LocalApplicationData) gehört zur Testumgebung, nicht zum Anwender.
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(_Dokumente, "Anwenderdaten"))
         ' Wie start.sh: Mono hält die Registry im Ordner MONO_REGISTRY_PATH.
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(_Dokumente, "Registry"))
         Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders")
@@ -163,6 +165,8 @@ Friend NotInheritable Class Testumgebung
         Meldungen.Clear()
         Antworten.Clear()
         If frmHaupt Is Nothing OrElse frmHaupt.IsDisposed Then
+            ' Der Zähler ist modulweit; ein neues Hauptfenster beginnt wie der Programmstart ohne Gebühren.
+            modVariablen.intGebuehrenAnzahl = 0
             frmHaupt = Global.CynoRia.My.MyProject.Forms.frmStrafkosten
             ' Hinter der Lizenzprüfung; die Befehlszeile des Testprozesses ist keine Rechnungsdatei.
             For Each strFeld As String In {"bolProgrammstart", "bolProgrammstart2"}
@@ -187,7 +191,10 @@ Friend NotInheritable Class Testumgebung
     End Function
 
     Friend Shared Function Feld(Of T)(frm As Object, strName As String) As T
-        Dim fi = frm.GetType.GetField(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
+        Const bf = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+        Dim fi = frm.GetType.GetField(strName, bf)
+        ' WithEvents-Felder sind Eigenschaften
+        If fi Is Nothing Then Return CType(frm.GetType.GetProperty(strName, bf).GetValue(frm), T)
         Return CType(fi.GetValue(frm), T)
     End Function
 
