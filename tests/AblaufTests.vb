@@ -44,7 +44,12 @@ Public Class AblaufTests
     <Fact>
     Public Sub Hinweis_auf_Anrechnung_und_Einsteiger_Karten()
         Testumgebung.Ausfuehren(Sub()
+                                    ' wie ein neuer Anwender, auch wenn frühere Durchgänge den Modus beendet haben
+                                    Einsteiger.An = False
+                                    Einsteiger.An = True
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    ' wie nach dem Einschalten in den Einstellungen
+                                    frm.Einsteiger_neu_einlesen()
                                     Assert.True(frm.karteSchritt1.Visible)
                                     GebuehrenTests.Knoten_klicken(frm, "Erster Rechtszug - Teil 3")
                                     Assert.False(frm.karteSchritt1.Visible)
@@ -57,7 +62,6 @@ Public Class AblaufTests
                                     Testumgebung.Aufrufen(frm, "Einsteigerkarte_Beenden", frm.karteSchritt3, EventArgs.Empty)
                                     Assert.False(frm.karteSchritt3.Visible OrElse frm.karteSchritt2.Visible OrElse frm.karteSchritt1.Visible)
                                     Assert.False(Einsteiger.An)
-                                    Einsteiger.An = True
                                 End Sub)
     End Sub
 

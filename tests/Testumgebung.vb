@@ -76,6 +76,10 @@ Friend NotInheritable Class Testumgebung
 
     Private Shared Sub Schleife()
         AddHandler Application.Idle, AddressOf Leerlauf
+        ' Auch wenn die Nachrichtenschlange nie leer wird (kein Idle), kommen Dialoge an die Reihe.
+        Dim tmr As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler tmr.Tick, AddressOf Leerlauf
+        tmr.Start()
         For Each a As Action In queAuftraege.GetConsumingEnumerable
             a.Invoke()
         Next
