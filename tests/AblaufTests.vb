@@ -100,4 +100,23 @@ Public Class AblaufTests
                                     Testumgebung.Aufrufen(frm2, "tsmiStartknotenStandard_Click", Nothing, EventArgs.Empty)
                                 End Sub)
     End Sub
+    <Fact>
+    Public Sub Verfahrensdaten_der_Strafsache()
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    Assert.Equal("Partei", frm.lblPartei1.Text)
+                                    GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
+                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
+                                    ' Eine Gebühr aus Teil 4 macht die Rechnung zur Strafsache.
+                                    Assert.Equal("gegen", frm.lblPartei1.Text)
+                                    Assert.Equal("wegen", frm.lblPartei2.Text)
+                                    frm.txtKaeufer_Name.Text = "Muster"
+                                    frm.txtKaeufer_Strasse.Text = "Hauptstraße 1"
+                                    frm.txtKaeufer_PLZ.Text = "12345"
+                                    frm.txtKaeufer_Ort.Text = "Musterstadt"
+                                    Assert.Equal("Musterstadt", modVariablen.strKaeuferOrt)
+                                    Testumgebung.Aufrufen(frm, "cmdFaellig_plus14_Click", frm.cmdFaellig_plus14, EventArgs.Empty)
+                                    Assert.Equal(Today.AddDays(14), frm.dtpFaelligkeit.Value.Date)
+                                End Sub)
+    End Sub
 End Class
