@@ -14,6 +14,8 @@ export MONO_REGISTRY_PATH="$dokumente/Registry"
 schluessel="$MONO_REGISTRY_PATH/LocalMachine/software/microsoft/windows/currentversion/explorer/shell folders"
 mkdir -p "$schluessel"
 printf '<values>\n<value name="Common Documents"\ntype="string">%s</value>\n</values>\n' "$dokumente" > "$schluessel/values.xml"
+# Ersatz der Windows-Shell (explorer.exe, xdg-open): protokolliert, was geöffnet werden soll
+export PATH="$wurzel/stubs/desktop:$PATH"
 export MONO_IOMAP=all LANG=de_DE.UTF-8
 programm=QuanoBex-RVGpremium.exe
 if [ "${1:-}" = "zeit" ]; then programm=QuanoBex-Zeiterfassung.exe; shift; fi

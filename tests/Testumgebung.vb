@@ -133,6 +133,30 @@ Friend NotInheritable Class Testumgebung
                         End Function)
     End Sub
 
+    ''' <summary>
+    ''' Bedient den nächsten Datei-Dialog (Öffnen, Speichern unter) wie ein Anwender: Dateiname  _
+    ''' eintragen und bestätigen. Vorschlag erhält den Namen, den das Programm vorgeschlagen hat.
+    ''' </summary>
+    Friend Shared Sub Datei_waehlen(strPfad As String, Optional Vorschlag As Action(Of String) = Nothing)
+        lstBediener.Add(Function(f As Form)
+                            If f.GetType.Name <> "DialogForm" OrElse Not f.Visible Then Return False
+                            f.BeginInvoke(New MethodInvoker(Sub()
+                                                                Dim lstAlle As New List(Of Control)
+                                                                Dim sammeln As Action(Of Control) = Nothing
+                                                                sammeln = Sub(c)
+                                                                              lstAlle.Add(c)
+                                                                              For Each k As Control In c.Controls : sammeln(k) : Next
+                                                                          End Sub
+                                                                sammeln(f)
+                                                                Dim cbo = lstAlle.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                                                                Vorschlag?.Invoke(cbo.Text)
+                                                                cbo.Text = strPfad
+                                                                CType(f.AcceptButton, Button).PerformClick()
+                                                            End Sub))
+                            Return True
+                        End Function)
+    End Sub
+
     Private Shared Sub Leerlauf(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             If f.GetType.Name = "MessageBoxForm" Then

@@ -47,22 +47,22 @@ Public NotInheritable Class frmInfo
     End Sub
 
     Private Sub LinkQuanoBex_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkQuanoBex.LinkClicked
-        System.Diagnostics.Process.Start("https://kanzleisoftware.example/product/rvg-premium/")
+        Shell_oeffnen("https://kanzleisoftware.example/product/rvg-premium/")
     End Sub
 
     Private Sub LinkLizenzen_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLizenzen.LinkClicked
         Dim strDatei As String = IO.Path.Combine(Application.StartupPath, "Lizenzen_Drittanbieter.txt")
-        ' Process.Start opens the file in its associated program; any failure here ends in the
+        ' Shell_oeffnen opens the file in its associated program; any failure here ends in the
         ' not-found message.
         Try
-            Process.Start(strDatei)
+            Shell_oeffnen(strDatei)
         Catch ex As Exception
             MsgBox("Die Datei mit den Lizenztexten wurde nicht gefunden:" & vbCrLf & strDatei, MsgBoxStyle.Information, "QuanoBex RVG premium: Lizenzen")
         End Try
     End Sub
 
     Private Sub LinkMail_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkMail.LinkClicked
-        System.Diagnostics.Process.Start("mailto:info@kanzleisoftware.example")
+        Shell_oeffnen("mailto:info@kanzleisoftware.example")
     End Sub
 
 End Class

@@ -282,20 +282,12 @@ Err_Liquidation_neu:
 
     Public Sub DateiOeffnen() ' Aufruf vom Mandantenmenü
         Dim strDatei As String
-        Dim Laenge As Integer
 
         Try
-            strDatei = Command()
             strDatei = Command() ' Vom Mandantenmodul übergebene Datei
-            ' Das erste Zeichen entfernen
-            Laenge = Len(strDatei)
-            ' The path arrives wrapped in one character on each side, so the first and last
-            ' characters are cut, for example `"X.lsr"` becomes X.lsr. A command line shorter than
-            ' two characters makes Right or Left throw, which ends in the catch message.
-            strDatei = Strings.Right(strDatei, Laenge - 1)
-            ' das letzte Zeichen abschneiden
-            Laenge = Len(strDatei)
-            strDatei = Strings.Left(strDatei, Laenge - 1)
+            ' The path may arrive in quotes (`"X.lsr"` from the file association) or bare, as on
+            ' Linux; the quotes are removed.
+            strDatei = strDatei.Trim().Trim(""""c)
             ' Überprüfen ob es sich um eine Dokumentdatei handelt
             If Strings.Right(strDatei.ToLower, 4) <> ".lsr" And Strings.Right(strDatei.ToLower, 4) <> ".lsv" Then
                 ' da ist etwas schief gelaufen. Ende

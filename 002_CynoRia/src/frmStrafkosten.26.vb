@@ -132,7 +132,7 @@ Partial Public Class frmStrafkosten
 
             If System.IO.File.Exists(strHilfeDatei) Then
                 ' Shell execution opens the PDF with the viewer registered for it.
-                Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(strHilfeDatei) With {.UseShellExecute = True})
+                Shell_oeffnen(strHilfeDatei)
             Else
                 MsgBox("Hilfedatei wurde nicht am vorgesehenen Ort gefunden!", vbInformation, "QuanoBex RVG premium: Hilfedatei fehlt")
             End If
