@@ -40,6 +40,9 @@ Friend NotInheritable Class Testumgebung
 
         ' Einsteiger.txt (LocalApplicationData) gehört zur Testumgebung, nicht zum Anwender.
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(_Dokumente, "Anwenderdaten"))
+        ' Wie start.sh: der Ersatz der Windows-Shell (stubs/desktop) protokolliert, was geöffnet wird.
+        Environment.SetEnvironmentVariable("PATH", Path.Combine(_Wurzel, "stubs", "desktop") & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Environment.SetEnvironmentVariable("QUANOBEX_DESKTOP_LOG", Desktop_Protokoll)
         ' Wie start.sh: Mono hält die Registry im Ordner MONO_REGISTRY_PATH.
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(_Dokumente, "Registry"))
         Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders")
@@ -69,6 +72,26 @@ Friend NotInheritable Class Testumgebung
             Kopieren(strUnter, Path.Combine(strNach, Path.GetFileName(strUnter)))
         Next
     End Sub
+
+    Friend Shared ReadOnly Property Desktop_Protokoll As String
+        Get
+            Return Path.Combine(_Dokumente, "Desktop.log")
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Wartet, bis der Shell-Ersatz eine Zeile protokolliert hat, die strTeil enthält (er läuft als eigener Prozess).
+    ''' </summary>
+    Friend Shared Function Geoeffnet(strTeil As String) As String
+        For i As Integer = 1 To 50
+            If File.Exists(Desktop_Protokoll) Then
+                Dim strZeile = File.ReadAllLines(Desktop_Protokoll).LastOrDefault(Function(z) z.Contains(strTeil))
+                If strZeile IsNot Nothing Then Return strZeile
+            End If
+            Threading.Thread.Sleep(100)
+        Next
+        Return ""
+    End Function
 
     Friend Shared Function Systemdatei(strName As String) As String
         Return Path.Combine(_Dokumente, "QuanoBexData", "QuanoBex-RVGpremium", "System", strName)

@@ -24,8 +24,9 @@ Partial Public Class frmStrafkosten
             ' created if needed and opened.
             Dim strOrdner As String = If(System.IO.Directory.Exists(strJahresPfad), strJahresPfad, strERechnungsPfad)
             System.IO.Directory.CreateDirectory(strOrdner)
-            ' The path is quoted so that folders with spaces open correctly in Explorer.
-            Process.Start("explorer.exe", """" & strOrdner & """")
+            ' The path is quoted so that folders with spaces open correctly in Explorer. A trailing
+            ' backslash would escape the closing quote, so it is left off.
+            Process.Start("explorer.exe", """" & strOrdner.TrimEnd("\"c) & """")
         Catch ex As Exception
             ' Every error is reported here, with the root path even when the year folder was the
             ' target.
