@@ -340,7 +340,9 @@ Fehler:
         '
         Dim blnSpeicherung As Boolean = grundstellungen.Konstanten_speichern
 
-        ' Hiding keeps the form instance alive. Cancel closes it instead.
+        ' Hiding keeps the form instance alive. Cancel closes it instead. The result ends the
+        ' dialog, so that Mono frees the main window again.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
         Exit Sub
 
