@@ -64,4 +64,24 @@ Public Class EinstellungenTests
                                 End Sub)
         Testumgebung.Daten_zuruecksetzen()
     End Sub
+
+    <Fact>
+    Public Sub Pfad_der_E_Rechnungen_waehlen_und_speichern()
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    Dim strVorher As String = modVariablen.strERechnungsPfad
+                                    Testumgebung.Bedienen(Of frmPfadEinstellungen)(Sub(f)
+                                                                                       ' Im Ordnerdialog den angebotenen Ordner bestätigen
+                                                                                       Testumgebung.Ordner_bestaetigen()
+                                                                                       f.btnERechnungsPfad.PerformClick()
+                                                                                       f.cmdOK.PerformClick()
+                                                                                   End Sub)
+                                    frm.ToolStripMenuItemPfadeinstellungen.PerformClick()
+                                    ' Der gewählte Ordner kommt mit abschließendem Trenner zurück und steht in der INI.
+                                    Assert.Equal(strVorher.Replace("\", "/"), modVariablen.strERechnungsPfad.Replace("\", "/"))
+                                    Assert.EndsWith("\", modVariablen.strERechnungsPfad)
+                                    Assert.Contains("Pfaderech=" & modVariablen.strERechnungsPfad & vbLf, Ini())
+                                End Sub)
+        Testumgebung.Daten_zuruecksetzen()
+    End Sub
 End Class

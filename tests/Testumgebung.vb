@@ -180,6 +180,17 @@ Friend NotInheritable Class Testumgebung
                         End Function)
     End Sub
 
+    ''' <summary>
+    ''' Bedient den nächsten Ordner-Dialog: den angebotenen Ordner bestätigen.
+    ''' </summary>
+    Friend Shared Sub Ordner_bestaetigen()
+        lstBediener.Add(Function(f As Form)
+                            If f.GetType.Name <> "DialogForm" OrElse Not f.Visible Then Return False
+                            f.BeginInvoke(New MethodInvoker(Sub() CType(f.AcceptButton, Button).PerformClick()))
+                            Return True
+                        End Function)
+    End Sub
+
     Private Shared Sub Leerlauf(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             If f.GetType.Name = "MessageBoxForm" Then

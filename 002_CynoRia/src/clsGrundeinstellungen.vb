@@ -178,7 +178,7 @@ Public Class clsGrundeinstellungen
                             Case "Rpraefix"
                                 strAnfang = CType(strZeile(1), String)
                             Case "Rsuffix"
-                                If strEnde <> "" Then
+                                If strZeile(1) <> "" Then
                                     strEnde = CType(strZeile(1), String)
                                 Else
                                     ' The default suffix is "/" plus the last two digits of the

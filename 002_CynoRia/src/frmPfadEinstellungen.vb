@@ -24,11 +24,11 @@ Public Class frmPfadEinstellungen
     ''' <summary>
     ''' Ordner auswählen lassen
     ''' </summary>
-    ''' <returns>Der gewählte Ordner, "" bei Abbruch</returns>
+    ''' <returns>Der gewählte Ordner mit abschließendem "\" wie die Standardpfade, "" bei Abbruch</returns>
     Private Function Ordner_waehlen(owner As IWin32Window, strTitel As String, strStartpfad As String) As String
 
         Using dlg As New FolderBrowserDialog With {.Description = strTitel, .SelectedPath = strStartpfad, .ShowNewFolderButton = True}
-            If dlg.ShowDialog(owner) = DialogResult.OK Then Return dlg.SelectedPath
+            If dlg.ShowDialog(owner) = DialogResult.OK Then Return dlg.SelectedPath.TrimEnd("\"c, "/"c) & "\"
         End Using
         Return ""
 
