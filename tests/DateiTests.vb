@@ -74,4 +74,31 @@ Public Class DateiTests
                                 End Sub)
         Assert.Equal(File.ReadAllText(strDatei1), File.ReadAllText(strDatei2))
     End Sub
+
+    <Fact>
+    Public Sub Musterrechnung_speichern_oeffnen_und_Werte_einsetzen()
+        Dim strMuster As String = Path.Combine(Testumgebung.Dokumente, "Muster Zivil.lsv")
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    GebuehrenTests.Knoten_klicken(frm, "Erster Rechtszug - Teil 3")
+                                    GebuehrenTests.Wertgebuehr_eintragen(frm, "VV 3100 Verfahrensgebühr", "5000")
+                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 3104 Terminsgebühr")
+                                    Testumgebung.Datei_waehlen(strMuster)
+                                    frm.ToolStripMenuItemMusterSpeichern.PerformClick()
+                                    Assert.True(File.Exists(strMuster))
+
+                                    frm.ToolStripButtonNeu.PerformClick()
+                                    Testumgebung.Datei_waehlen(strMuster)
+                                    Testumgebung.Bedienen(Of frmMusterwert)(Sub(f)
+                                                                                Testumgebung.Feld(Of TextBox)(f, "txtHaupt").Text = "8.000,00"
+                                                                                Testumgebung.Feld(Of Button)(f, "btnOK").PerformClick()
+                                                                            End Sub)
+                                    frm.ToolStripMenuItemMusterOeffnen.PerformClick()
+                                    ' 2025: 8.000 € ergeben 533,00 €
+                                    Assert.Equal("VV 3100 Verfahrensgebühr (Satz 1,3 aus 8.000,00 €)", frm(0))
+                                    Assert.Equal("692,90 €", frm.PosBetrag(0))
+                                    Assert.Equal("639,60 €", frm.PosBetrag(1))
+                                    Assert.EndsWith("Musterrechnung Muster Zivil", frm.Text)
+                                End Sub)
+    End Sub
 End Class
