@@ -21,8 +21,9 @@ Public Module modAdressbuch
     ''' <summary>Vollständiger Pfad des Adressbuch-Ordners.</summary>
     Public Function Adressbuch_Ordner() As String
         ' Sibling folder "bdAdressen" of strPfadQuanoBexLocal, resolved to an absolute path; the
-        ' trailing backslash lets Adressbuch_Datei append the file name.
-        Return Path.GetFullPath(Path.Combine(strPfadQuanoBexLocal, "..", "bdAdressen")) & "\"
+        ' trailing backslash lets Adressbuch_Datei append the file name. The separators are
+        ' the system's before "..", which is resolved against the real folder also on Linux.
+        Return Path.GetFullPath(Path.Combine(strPfadQuanoBexLocal.Replace("\"c, Path.DirectorySeparatorChar), "..", "bdAdressen")) & "\"
     End Function
 
     Public Function Adressbuch_Datei() As String
