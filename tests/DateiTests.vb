@@ -101,4 +101,25 @@ Public Class DateiTests
                                     Assert.EndsWith("Musterrechnung Muster Zivil", frm.Text)
                                 End Sub)
     End Sub
+
+    <Fact>
+    Public Sub Briefkopfliste_nach_Textverarbeitung()
+        Dim strVorlagen As String = Path.Combine(Testumgebung.Dokumente, "QuanoBexData", "bdVorlagen")
+        Directory.CreateDirectory(strVorlagen)
+        For Each strName As String In {"Rechnungsvorlage.dotx", "Kanzlei Zweigstelle.dotx", "Rechnungsvorlage.ott", "Notiz.txt"}
+            File.WriteAllText(Path.Combine(strVorlagen, strName), "")
+        Next
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    Testumgebung.Aufrufen(frm, "ToolStripComboBoxVorlageAendern_Click", Nothing, EventArgs.Empty)
+                                    Assert.Equal({"Kanzlei Zweigstelle.dotx", "Rechnungsvorlage.dotx"}, frm.ToolStripComboBoxVorlageAendern.Items.Cast(Of String).ToArray)
+                                    frm.ToolStripComboBoxVorlageAendern.SelectedIndex = 0
+                                    Assert.Equal("Kanzlei Zweigstelle.dotx", modVariablen.strVorlage)
+                                    modVariablen.strAuswahlTextverarbeitung = "oo"
+                                    frm.loadVorlagen()
+                                    Assert.Equal({"Rechnungsvorlage.ott"}, frm.ToolStripComboBoxVorlageAendern.Items.Cast(Of String).ToArray)
+                                    Assert.Equal("Rechnungsvorlage.ott", modVariablen.strVorlage)
+                                End Sub)
+        Testumgebung.Daten_zuruecksetzen()
+    End Sub
 End Class
