@@ -277,7 +277,7 @@ Partial Public Class frmStrafkosten
     ''' </summary>
     ''' <returns></returns>
     Friend Function Systemordner() As String
-        Dim strSystemdatenbank As String = (New clsGrundeinstellungen)("RVG_" & intRVG & "\gebuehren.txt")
+        Dim strSystemdatenbank As String = (New clsGrundeinstellungen)("RVG_" & intRVG & "\Gebuehren.txt")
         If strSystemdatenbank = "" Then Return ""
         ' Two levels above the fee table file, e.g. "D:\A\B\gebuehren.txt" gives "D:\A".
         Return Path.GetDirectoryName(Path.GetDirectoryName(strSystemdatenbank))

@@ -139,7 +139,7 @@ Fehlermeldung:
 
                 ' Gebührentexte einmalig einlesen (statt pro Eigenschaft je Zeile neu).
                 Dim dicGebuehren As New Dictionary(Of String, String())
-                Dim strSystemdatei As String = (New clsGrundeinstellungen())("RVG_" & intRVG & "\gebuehren.txt")
+                Dim strSystemdatei As String = (New clsGrundeinstellungen())("RVG_" & intRVG & "\Gebuehren.txt")
                 If strSystemdatei <> "" Then
                     For Each strZeile In File.ReadAllLines(strSystemdatei, UTF8)
                         Dim strF() As String = strZeile.Split(";"c)

@@ -72,9 +72,16 @@ Public Module modRechenkette
 
         objAngelegenheit.Pauschalenbasis = decSumme
 
-        ' With a fee sum of 60.00 this gives 12.00; with 150.00 it gives 20.00.
-        objAngelegenheit.Pauschale7002 = Math.Min(20, Runden(decSumme * 0.2D))
+        objAngelegenheit.Pauschale7002 = Pauschale7002(decSumme)
     End Sub
+
+    ''' <summary>
+    ''' Pauschale Nr. 7002 VV: 20 % der Gebühren, höchstens 20 €
+    ''' </summary>
+    Public Function Pauschale7002(decSumme As Decimal) As Decimal
+        ' With a fee sum of 60.00 this gives 12.00; with 150.00 it gives 20.00.
+        Return Math.Min(20, Runden(decSumme * 0.2D))
+    End Function
 
     Public Function Umsatzsteuer(objRechnung As clsRechnung, decSteuerpflichtig As Decimal) As Decimal
         Dim decBruttogebufrei As Decimal = 0
