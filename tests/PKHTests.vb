@@ -58,4 +58,61 @@ Public Class PKHTests
         Assert.Equal(20D, modRechenkette.Pauschale7002(100D))
         Assert.Equal(20D, modRechenkette.Pauschale7002(1000D))
     End Sub
+
+    Private Shared Function Kostenzeilen(frm As frmStrafkosten) As List(Of String)
+        Dim lst = CType(GetType(modPKHAntrag).GetMethod("Kostenzeilen", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {frm}), IEnumerable)
+        Dim lstText As New List(Of String)
+        For Each a In lst
+            ' Der bedingte Trennstrich (Word: Zeichen 31) gehört zur Ausgabe, nicht zum Text.
+            Dim feld = Function(n As String) a.GetType.GetField(n).GetValue(a)
+            lstText.Add(String.Join(";", feld("VV"), CStr(feld("Bezeichnung")).Replace(ChrW(31), ""), CDec(feld("Wert")).ToString("0.00"), CDec(feld("Betrag49")).ToString("0.00"), CDec(feld("Regel13")).ToString("0.00")))
+        Next
+        Return lstText
+    End Function
+
+    <Fact>
+    Public Sub PKH_Antrag_Erklaerungen_speichern_und_Kostenzeilen()
+        Dim strDatei As String = IO.Path.Combine(Testumgebung.Dokumente, "pkh.lsr")
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    PKH_waehlen(frm)
+                                    GebuehrenTests.Knoten_klicken(frm, "Erster Rechtszug - Teil 3")
+                                    GebuehrenTests.Wertgebuehr_eintragen(frm, "VV 3100 Verfahrensgebühr", "5000")
+                                    Testumgebung.Bedienen(Of frmPosition)(Sub(f)
+                                                                              Dim dgv = Testumgebung.Feld(Of DataGridView)(f, "dgvErhoehung")
+                                                                              If dgv.Rows.Count = 0 Then Testumgebung.Feld(Of Button)(f, "btnErhoehungNeu").PerformClick()
+                                                                              If dgv.IsCurrentCellInEditMode Then dgv.EditingControl.Text = "1" Else dgv.Rows(0).Cells(0).Value = "1"
+                                                                              Testumgebung.Feld(Of Button)(f, "btnOK").PerformClick()
+                                                                          End Sub)
+                                    GebuehrenTests.Markieren(frm, 0)
+                                    frm.ts_Rechnung_Auftraggeber.PerformClick()
+                                    ' Erklärungen: nicht außergerichtlich vertreten, 150 € Vorschuss aus der Staatskasse
+                                    Testumgebung.Bedienen(Of frmPKHAntrag)(Sub(f)
+                                                                               f.optNichtVertreten.Checked = True
+                                                                               f.txtVorschuesse47.Text = "150,00"
+                                                                               f.txtBegruendung.Text = "Umfangreiche Beweisaufnahme"
+                                                                               f.cmdOK.PerformClick()
+                                                                           End Sub)
+                                    Testumgebung.Aufrufen(frm, "cmdPKHErklaerungen_Click", frm.cmdPKHErklaerungen, EventArgs.Empty)
+                                    ' Kostenzeilen: § 49 (310,00 €) neben § 13 (354,50 €), Erhöhung 0,3, Pauschale 7002
+                                    Assert.Equal({"3100;Verfahrensgebühr (1,3);5000,00;403,00;460,85",
+                                                  "1008;Erhöhung mehrere Auftraggeber (0,3);5000,00;93,00;106,35",
+                                                  "Pauschale 7002;Entgelte für Post- und Telekommunikationsdienstleistungen;0,00;20,00;20,00"}, Kostenzeilen(frm).ToArray)
+                                    ' Die Erklärungen stehen in der .lsr und kommen beim Öffnen zurück.
+                                    Testumgebung.Datei_waehlen(strDatei)
+                                    frm.ToolStripMenuItemSpeichernUnter.PerformClick()
+                                    frm.ToolStripButtonNeu.PerformClick()
+                                    Assert.Equal(0D, Testumgebung.Feld(Of clsPKHAntrag)(frm, "objPKHAntrag").Vorschuesse47)
+                                    Testumgebung.Datei_waehlen(strDatei)
+                                    frm.ToolStripButtonOeffnen.PerformClick()
+                                    Dim objAntrag = Testumgebung.Feld(Of clsPKHAntrag)(frm, "objPKHAntrag")
+                                    Assert.True(frm.optPKH.Checked)
+                                    Assert.Equal(150D, objAntrag.Vorschuesse47)
+                                    Assert.Equal(1, objAntrag.Vertretung)
+                                    Assert.Equal("Umfangreiche Beweisaufnahme", objAntrag.Begruendung)
+                                    Assert.Equal(3, Kostenzeilen(frm).Count)
+                                    frm.optWahlanwalt.Checked = True
+                                    Testumgebung.Aufrufen(frm, "optWahlanwalt_Click", frm.optWahlanwalt, EventArgs.Empty)
+                                End Sub)
+    End Sub
 End Class
