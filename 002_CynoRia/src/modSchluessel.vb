@@ -26,45 +26,7 @@ Module modSchluessel
         strRegistrierung = LineInput(shtDateiNummer)
         strNeu = LineInput(shtDateiNummer)
         FileClose(shtDateiNummer)
-        strZehner = Mid(strNeu, 8, 1)
-        strEiner = Mid(strNeu, 4, 1)
-        Select Case strEiner
-            Case 5
-                strEiner = 1
-            Case 6
-                strEiner = 2
-            Case 4
-                strEiner = 3
-            Case 7
-                strEiner = 4
-            Case 3
-                strEiner = 5
-            Case 8
-                strEiner = 6
-            Case 2
-                strEiner = 7
-            Case 0
-                strEiner = 8
-            Case 1
-                strEiner = 9
-            Case 9
-                strEiner = 0
-        End Select
-        Select Case strZehner
-            Case 7
-                strZehner = 0
-            Case 6
-                strZehner = 1
-            Case 3
-                strZehner = 2
-            Case 1
-                strZehner = 3
-            Case 8
-                strZehner = 4
-            Case 0
-                strZehner = 5
-        End Select
-        lngAufrufe = strZehner & strEiner
+        lngAufrufe = Aufrufe_entschluesseln(strNeu)
         Datei_lesen = lngAufrufe
         Exit Function
 
@@ -134,9 +96,61 @@ Fehler:
     End Sub
 
     ''' <summary>
+    ''' Die Zahl der Aufrufe aus der fünften Zeile der Lizenzdatei (Einer an Stelle 4, Zehner an Stelle 8)
+    ''' </summary>
+    Private Function Aufrufe_entschluesseln(ByVal strZeile As String) As Integer
+        strZehner = Mid(strZeile, 8, 1)
+        strEiner = Mid(strZeile, 4, 1)
+        Select Case strEiner
+            Case 5
+                strEiner = 1
+            Case 6
+                strEiner = 2
+            Case 4
+                strEiner = 3
+            Case 7
+                strEiner = 4
+            Case 3
+                strEiner = 5
+            Case 8
+                strEiner = 6
+            Case 2
+                strEiner = 7
+            Case 0
+                strEiner = 8
+            Case 1
+                strEiner = 9
+            Case 9
+                strEiner = 0
+        End Select
+        Select Case strZehner
+            Case 7
+                strZehner = 0
+            Case 6
+                strZehner = 1
+            Case 3
+                strZehner = 2
+            Case 1
+                strZehner = 3
+            Case 8
+                strZehner = 4
+            Case 0
+                strZehner = 5
+        End Select
+        Return CInt(strZehner & strEiner)
+    End Function
+
+    ''' <summary>
     ''' Verbleibende Testaufrufe aus der fünften Zeile der Lizenzdatei; 0, wenn die Zeile die Prüfung nicht besteht
+    ''' (dieselbe Prüfzahl wie in frmDemo.Daten_prüfen)
     ''' </summary>
     Public Function Testaufrufe_lesen(ByVal strZeile As String) As Integer
-        Throw New NotImplementedException("[4/10]")
+        Try
+            Dim intAufrufe As Integer = Aufrufe_entschluesseln(strZeile)
+            If CInt(Left(strZeile, 3)) <> CDbl(Left(CStr((intAufrufe + 3) * 127), 3)) Then Return 0
+            Return intAufrufe
+        Catch ex As InvalidCastException
+            Return 0
+        End Try
     End Function
 End Module

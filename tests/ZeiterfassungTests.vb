@@ -1,0 +1,86 @@
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Xml.Linq
+
+''' <summary>
+''' Die Zeiterfassung (ZalsaZo): Zeit starten und stoppen, Tätigkeit übernehmen, Excel-Export, Testaufrufe der Lizenzdatei
+''' </summary>
+Public Class ZeiterfassungTests
+    Implements IDisposable
+
+    Private ReadOnly strOrdner As String = Path.Combine(Path.GetTempPath(), "ZeiterfassungTests_" & Guid.NewGuid.ToString("N"))
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Directory.Exists(strOrdner) Then Directory.Delete(strOrdner, True)
+    End Sub
+
+    Private Shared Sub Zeile_klicken(frm As Form, lv As ListView, intX As Integer)
+        Dim itm As ListViewItem = lv.Items(0)
+        Testumgebung.Aufrufen(frm, "lvVerfahren_MouseClick", lv, New MouseEventArgs(MouseButtons.Left, 1, intX, itm.Bounds.Top + 2, 0))
+    End Sub
+
+    <Fact>
+    Public Sub Zeit_starten_stoppen_Taetigkeit_uebernehmen_und_nach_Excel_exportieren()
+        Dim strXlsx As String = Path.Combine(strOrdner, "export.xlsx")
+        Testumgebung.Ausfuehren(Sub()
+                                    ZalsaZo.Programm.strOrdner = strOrdner
+                                    Dim v As New clsZeitVerfahren With {.Zeichen = "12/26", .Mandant = "Müller", .Stundensatz1 = 240D, .Takt = 15}
+                                    Call New clsZeitJournal(strOrdner, Environment.UserName).Verfahren_speichern(v)
+                                    Using frm As New ZalsaZo.frmZeiterfassung
+                                        frm.Show()
+                                        Application.DoEvents()
+                                        Dim lv = Testumgebung.Feld(Of ListView)(frm, "lvVerfahren")
+                                        Assert.Equal("12/26", lv.Items(0).SubItems(1).Text)
+                                        ' ▶ in der ersten Spalte startet, ein zweiter Klick beendet die Zeit
+                                        Zeile_klicken(frm, lv, 5)
+                                        Assert.NotNull(clsZeitStand.Lesen(strOrdner).Laufender_Eintrag(Testumgebung.Feld(Of TextBox)(frm, "txtPerson").Text))
+                                        Zeile_klicken(frm, lv, 5)
+                                        ' die Tätigkeit wird abgefragt und übernommen
+                                        Assert.True(Testumgebung.Feld(Of Control)(frm, "pnlTaetigkeit").Visible)
+                                        Testumgebung.Feld(Of ComboBox)(frm, "cboTaetigkeit").Text = "Aktenstudium"
+                                        Testumgebung.Feld(Of Button)(frm, "btnUebernehmen").PerformClick()
+                                        Dim e As clsZeitEintrag = clsZeitStand.Lesen(strOrdner).Eintraege(v.Id).Single
+                                        Assert.Equal("Aktenstudium", e.Taetigkeit)
+                                        Assert.False(e.Laeuft)
+                                        ' Excel-Export des gewählten Verfahrens
+                                        Zeile_klicken(frm, lv, 100)
+                                        Testumgebung.Datei_waehlen(strXlsx)
+                                        Testumgebung.Feld(Of Button)(frm, "btnExcel").PerformClick()
+                                        frm.Close()
+                                    End Using
+                                End Sub)
+        ' Die Datei ist ein OOXML-Paket mit Kopfzeile und einer Zeile je Eintrag; Datum als Datum, Betrag als Zahl
+        Using zip = ZipFile.OpenRead(strXlsx)
+            Assert.NotNull(zip.GetEntry("[Content_Types].xml"))
+            Assert.NotNull(zip.GetEntry("xl/workbook.xml"))
+            Dim xBlatt = XDocument.Load(zip.GetEntry("xl/worksheets/sheet1.xml").Open)
+            Dim ns As XNamespace = "http://schemas.openxmlformats.org/spreadsheetml/2006/main"
+            Dim lstZeilen = xBlatt.Descendants(ns + "row").ToList
+            Assert.Equal(2, lstZeilen.Count)
+            Assert.Equal("Verfahren", lstZeilen(0).Descendants(ns + "t").First.Value)
+            Dim lstZellen = lstZeilen(1).Elements(ns + "c").ToList
+            Assert.Equal("12/26", lstZellen(0).Value)
+            Assert.Equal("1", lstZellen(2).Attribute("s").Value)
+            Assert.Equal(Date.Today, Date.FromOADate(CDbl(lstZellen(2).Value)))
+            Assert.Equal("Aktenstudium", lstZellen(4).Value)
+            ' kurzer Lauf: eine Minute wird auf einen Takt von 15 Minuten aufgerundet, 60 €
+            Assert.Equal(60D, Decimal.Parse(lstZellen(8).Value, Globalization.CultureInfo.InvariantCulture))
+            Assert.Equal("2", lstZellen(8).Attribute("s").Value)
+            XDocument.Load(zip.GetEntry("xl/styles.xml").Open)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Testaufrufe_aus_der_fuenften_Zeile_der_Lizenzdatei()
+        Directory.CreateDirectory(strOrdner)
+        strLizenzdatei = Path.Combine(strOrdner, "lizenz.txt")
+        lngAufrufe = 12
+        Datei_schreiben()
+        Dim strZeile As String = File.ReadAllLines(strLizenzdatei)(4)
+        Assert.Equal(12, Testaufrufe_lesen(strZeile))
+        ' eine veränderte Ziffer besteht die Prüfzahl nicht mehr
+        Dim strVeraendert As String = strZeile.Substring(0, 3) & If(strZeile(3) = "7"c, "6", "7") & strZeile.Substring(4)
+        Assert.Equal(0, Testaufrufe_lesen(strVeraendert))
+        Assert.Equal(0, Testaufrufe_lesen("abc"))
+    End Sub
+End Class
