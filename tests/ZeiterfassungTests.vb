@@ -71,6 +71,58 @@ Public Class ZeiterfassungTests
     End Sub
 
     <Fact>
+    Public Sub Verfahren_anlegen_Eintrag_nachtragen_reaktivieren_bearbeiten_und_loeschen()
+        Testumgebung.Ausfuehren(Sub()
+                                    ZalsaZo.Programm.strOrdner = strOrdner
+                                    Using frm As New ZalsaZo.frmZeiterfassung
+                                        frm.Show()
+                                        Application.DoEvents()
+                                        ' neues Verfahren
+                                        Testumgebung.Bedienen(Of ZalsaZo.frmVerfahren)(Sub(f)
+                                                                                          Testumgebung.Feld(Of ComboBox)(f, "txtZeichen").Text = "3/26"
+                                                                                          Testumgebung.Feld(Of ComboBox)(f, "txtMandant").Text = "Weber"
+                                                                                          Testumgebung.Feld(Of TextBox)(f, "txtSatz1").Text = "180"
+                                                                                          Testumgebung.Feld(Of TextBox)(f, "txtTakt").Text = "6"
+                                                                                          Testumgebung.Feld(Of Button)(f, "btnOK").PerformClick()
+                                                                                      End Sub)
+                                        Testumgebung.Feld(Of Button)(frm, "btnNeu").PerformClick()
+                                        Dim v As clsZeitVerfahren = clsZeitStand.Lesen(strOrdner).Verfahren.Single
+                                        Assert.Equal("Weber", v.Mandant)
+                                        ' Eintrag nachtragen: 1:04 im 6-Minuten-Takt = 1:06 zu 180 € = 198 €
+                                        Testumgebung.Bedienen(Of ZalsaZo.frmEintrag)(Sub(f)
+                                                                                        Testumgebung.Feld(Of ComboBox)(f, "cboTaetigkeit").Text = "Schriftsatz"
+                                                                                        Testumgebung.Feld(Of TextBox)(f, "txtStunden").Text = "1"
+                                                                                        Testumgebung.Feld(Of TextBox)(f, "txtMinuten").Text = "4"
+                                                                                        Testumgebung.Feld(Of Button)(f, "btnOK").PerformClick()
+                                                                                    End Sub)
+                                        Testumgebung.Feld(Of Button)(frm, "btnNachtragen").PerformClick()
+                                        Dim e As clsZeitEintrag = clsZeitStand.Lesen(strOrdner).Eintraege(v.Id).Single
+                                        Assert.Equal(66, e.AbrechenbareMinuten)
+                                        Assert.Equal(198D, e.Betrag)
+                                        ' abgerechnet (wie durch die Übernahme in RVG premium) und wieder aktiviert
+                                        Call New clsZeitJournal(strOrdner, "rvg").Eintrag_uebertragen(e.Id, "Rechnung vom 02.03.2026")
+                                        Testumgebung.Aufrufen(frm, "Neu_lesen")
+                                        Dim lvE = Testumgebung.Feld(Of ListView)(frm, "lvEintraege")
+                                        lvE.Items(0).Selected = True
+                                        Testumgebung.Feld(Of Button)(frm, "btnAktivieren").PerformClick()
+                                        Assert.Single(clsZeitStand.Lesen(strOrdner).Offene_Eintraege(v.Id))
+                                        ' bearbeiten und löschen
+                                        lvE.Items(0).Selected = True
+                                        Testumgebung.Bedienen(Of ZalsaZo.frmEintrag)(Sub(f)
+                                                                                        Testumgebung.Feld(Of TextBox)(f, "txtMinuten").Text = "30"
+                                                                                        Testumgebung.Feld(Of Button)(f, "btnOK").PerformClick()
+                                                                                    End Sub)
+                                        Testumgebung.Feld(Of Button)(frm, "btnBearbeiten").PerformClick()
+                                        Assert.Equal(90, clsZeitStand.Lesen(strOrdner).Eintraege(v.Id).Single.Minuten)
+                                        lvE.Items(0).Selected = True
+                                        Testumgebung.Feld(Of Button)(frm, "btnEintragLoeschen").PerformClick()
+                                        Assert.Empty(clsZeitStand.Lesen(strOrdner).Eintraege(v.Id))
+                                        frm.Close()
+                                    End Using
+                                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Testaufrufe_aus_der_fuenften_Zeile_der_Lizenzdatei()
         Directory.CreateDirectory(strOrdner)
         strLizenzdatei = Path.Combine(strOrdner, "lizenz.txt")
