@@ -123,6 +123,38 @@ Public Class ZeiterfassungTests
     End Sub
 
     <Fact>
+    Public Sub Mini_Fenster_beendet_die_Zeit_Verwerfen_und_Ordner_nicht_erreichbar()
+        Testumgebung.Ausfuehren(Sub()
+                                    ZalsaZo.Programm.strOrdner = strOrdner
+                                    Dim v As New clsZeitVerfahren With {.Zeichen = "8/26", .Mandant = "Klein", .Stundensatz1 = 150D}
+                                    Call New clsZeitJournal(strOrdner, Environment.UserName).Verfahren_speichern(v)
+                                    Using frm As New ZalsaZo.frmZeiterfassung
+                                        frm.Show()
+                                        Application.DoEvents()
+                                        Zeile_klicken(frm, Testumgebung.Feld(Of ListView)(frm, "lvVerfahren"), 5)
+                                        ' Verkleinert zeigt das Programm bei laufender Zeit das Mini-Fenster (unter Xvfb ohne
+                                        ' Fenstermanager wird nicht verkleinert, daher hier direkt); ein Rechtsklick beendet die Zeit.
+                                        Dim frmKlein = Testumgebung.Feld(Of ZalsaZo.frmMini)(frm, "frmKlein")
+                                        frmKlein.Zeigen("8/26")
+                                        Assert.True(frmKlein.Visible)
+                                        Testumgebung.Aufrufen(frmKlein, "Maus_hoch", frmKlein, New MouseEventArgs(MouseButtons.Right, 1, 2, 2, 0))
+                                        Assert.False(clsZeitStand.Lesen(strOrdner).Eintraege(v.Id).Single.Laeuft)
+                                        ' die erfasste Zeit verwerfen
+                                        Testumgebung.Feld(Of Button)(frm, "btnVerwerfen").PerformClick()
+                                        Assert.Empty(clsZeitStand.Lesen(strOrdner).Eintraege(v.Id))
+                                        ' der Ordner ist nicht mehr erreichbar: der Hinweis erscheint
+                                        Dim strDatei As String = Path.Combine(strOrdner, "keinOrdner")
+                                        File.WriteAllText(strDatei, "")
+                                        ZalsaZo.Programm.strOrdner = strDatei
+                                        Testumgebung.Aufrufen(frm, "Stand_lesen")
+                                        Assert.True(Testumgebung.Feld(Of Label)(frm, "lblOrdner").Visible)
+                                        ZalsaZo.Programm.strOrdner = strOrdner
+                                        frm.Close()
+                                    End Using
+                                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Testaufrufe_aus_der_fuenften_Zeile_der_Lizenzdatei()
         Directory.CreateDirectory(strOrdner)
         strLizenzdatei = Path.Combine(strOrdner, "lizenz.txt")
