@@ -74,9 +74,14 @@ Public Class ZeiterfassungTests
     Public Sub Verfahren_anlegen_Eintrag_nachtragen_reaktivieren_bearbeiten_und_loeschen()
         Testumgebung.Ausfuehren(Sub()
                                     ZalsaZo.Programm.strOrdner = strOrdner
+                                    Einsteiger.An = True
                                     Using frm As New ZalsaZo.frmZeiterfassung
                                         frm.Show()
                                         Application.DoEvents()
+                                        ' die Einsteiger-Karte führt zum ersten Verfahren
+                                        Dim karte = Testumgebung.Feld(Of LawSchrittkarte)(frm, "karte")
+                                        Assert.True(karte.Visible)
+                                        Assert.Equal("Verfahren anlegen", karte.Titel)
                                         ' neues Verfahren
                                         Testumgebung.Bedienen(Of ZalsaZo.frmVerfahren)(Sub(f)
                                                                                           Testumgebung.Feld(Of ComboBox)(f, "txtZeichen").Text = "3/26"
@@ -88,6 +93,21 @@ Public Class ZeiterfassungTests
                                         Testumgebung.Feld(Of Button)(frm, "btnNeu").PerformClick()
                                         Dim v As clsZeitVerfahren = clsZeitStand.Lesen(strOrdner).Verfahren.Single
                                         Assert.Equal("Weber", v.Mandant)
+                                        Assert.NotEqual("Verfahren anlegen", karte.Titel)
+                                        ' ändern
+                                        Testumgebung.Feld(Of ListView)(frm, "lvVerfahren").Items(0).Selected = True
+                                        Testumgebung.Bedienen(Of ZalsaZo.frmVerfahren)(Sub(f)
+                                                                                          Testumgebung.Feld(Of ComboBox)(f, "txtMandant").Text = "Weber GmbH"
+                                                                                          Testumgebung.Feld(Of Button)(f, "btnOK").PerformClick()
+                                                                                      End Sub)
+                                        Testumgebung.Feld(Of Button)(frm, "btnAendern").PerformClick()
+                                        Assert.Equal("Weber GmbH", clsZeitStand.Lesen(strOrdner).Verfahren.Single.Mandant)
+                                        ' das Feld Person gilt für neue Einträge
+                                        Dim txtPerson = Testumgebung.Feld(Of TextBox)(frm, "txtPerson")
+                                        txtPerson.Focus()
+                                        txtPerson.Text = "Dr. Berg"
+                                        Testumgebung.Feld(Of Button)(frm, "btnNeu").Focus()
+                                        Application.DoEvents()
                                         ' Eintrag nachtragen: 1:04 im 6-Minuten-Takt = 1:06 zu 180 € = 198 €
                                         Testumgebung.Bedienen(Of ZalsaZo.frmEintrag)(Sub(f)
                                                                                         Testumgebung.Feld(Of ComboBox)(f, "cboTaetigkeit").Text = "Schriftsatz"
@@ -98,6 +118,7 @@ Public Class ZeiterfassungTests
                                         Testumgebung.Feld(Of Button)(frm, "btnNachtragen").PerformClick()
                                         Dim e As clsZeitEintrag = clsZeitStand.Lesen(strOrdner).Eintraege(v.Id).Single
                                         Assert.Equal(66, e.AbrechenbareMinuten)
+                                        Assert.Equal("Dr. Berg", e.Person)
                                         Assert.Equal(198D, e.Betrag)
                                         ' abgerechnet (wie durch die Übernahme in RVG premium) und wieder aktiviert
                                         Call New clsZeitJournal(strOrdner, "rvg").Eintrag_uebertragen(e.Id, "Rechnung vom 02.03.2026")
@@ -117,6 +138,9 @@ Public Class ZeiterfassungTests
                                         lvE.Items(0).Selected = True
                                         Testumgebung.Feld(Of Button)(frm, "btnEintragLoeschen").PerformClick()
                                         Assert.Empty(clsZeitStand.Lesen(strOrdner).Eintraege(v.Id))
+                                        ' das Verfahren löschen
+                                        Testumgebung.Feld(Of Button)(frm, "btnVerfahrenLoeschen").PerformClick()
+                                        Assert.Empty(clsZeitStand.Lesen(strOrdner).Verfahren)
                                         frm.Close()
                                     End Using
                                 End Sub)
