@@ -179,6 +179,29 @@ Public Class ZeiterfassungTests
     End Sub
 
     <Fact>
+    Public Sub Neues_Verfahren_aus_einer_Rechnung_vorschlagen()
+        Dim strRechnungen As String = Path.Combine(strOrdner, "Rechnungen")
+        Directory.CreateDirectory(strRechnungen)
+        File.WriteAllLines(Path.Combine(strRechnungen, "44-26.lsr"), {"$Geschäftszeichen$", "44/26", "$Kaeufer$", "Alpha GmbH", "Abteilung Recht"}, Text.Encoding.Default)
+        Testumgebung.Ausfuehren(Sub()
+                                    Const bf = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+                                    GetType(ZalsaZo.Programm).GetField("strRechnungsordner", bf).SetValue(Nothing, strRechnungen)
+                                    GetType(ZalsaZo.Programm).GetMethod("Vorschlaege_lesen", bf).Invoke(Nothing, Nothing)
+                                    Using f As New ZalsaZo.frmVerfahren(New clsZeitStand, Nothing)
+                                        f.Show()
+                                        Testumgebung.Feld(Of TextBox)(f, "txtSuche").Text = "alpha"
+                                        Dim lst = Testumgebung.Feld(Of ListBox)(f, "lstTreffer")
+                                        Assert.Equal(1, lst.Items.Count)
+                                        lst.SelectedIndex = 0
+                                        Testumgebung.Aufrufen(f, "Treffer_uebernehmen")
+                                        Assert.Equal("44/26", Testumgebung.Feld(Of ComboBox)(f, "txtZeichen").Text)
+                                        Assert.Equal("Alpha GmbH, Abteilung Recht", Testumgebung.Feld(Of ComboBox)(f, "txtMandant").Text)
+                                        f.Close()
+                                    End Using
+                                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Testaufrufe_aus_der_fuenften_Zeile_der_Lizenzdatei()
         Directory.CreateDirectory(strOrdner)
         strLizenzdatei = Path.Combine(strOrdner, "lizenz.txt")
