@@ -96,7 +96,7 @@ Public Class AblaufTests
                                     Assert.Contains("Startknoten=4 Strafsachen|Gebühren des Verteidigers|Vorbereitendes Verfahren", strIni)
                                     Dim frm2 = Testumgebung.Hauptfenster_oeffnen()
                                     Assert.Equal("Vorbereitendes Verfahren", frm2.tvTreeView.SelectedNode.Name)
-                                    Assert.Equal("VV 4104 Verfahrensgebühr vorbereitendes Verfahren", frm2.lvAuswahl2.Items(0).Text)
+                                    Assert.Equal("VV 4104 Verfahrensgebühr (Ermittl.-Verf.)", frm2.lvAuswahl2.Items(0).Text)
                                     Testumgebung.Aufrufen(frm2, "tsmiStartknotenStandard_Click", Nothing, EventArgs.Empty)
                                 End Sub)
     End Sub

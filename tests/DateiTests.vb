@@ -16,7 +16,7 @@ Public Class DateiTests
         GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
         GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
         GebuehrenTests.Knoten_klicken(frm, "Vorbereitendes Verfahren")
-        GebuehrenTests.Gebuehr_klicken(frm, "VV 4104 Verfahrensgebühr vorbereitendes Verfahren")
+        GebuehrenTests.Gebuehr_klicken(frm, "VV 4104 Verfahrensgebühr (Ermittl.-Verf.)")
         GebuehrenTests.Markieren(frm, 1)
         frm.ts_Rechnung_Erhoehen.PerformClick()
         GebuehrenTests.Knoten_klicken(frm, "7 Auslagen - Anrechnungen")

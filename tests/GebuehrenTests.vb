@@ -52,7 +52,7 @@ Public Class GebuehrenTests
                                     Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
                                     Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
                                     Knoten_klicken(frm, "Vorbereitendes Verfahren")
-                                    Gebuehr_klicken(frm, "VV 4104 Verfahrensgebühr vorbereitendes Verfahren")
+                                    Gebuehr_klicken(frm, "VV 4104 Verfahrensgebühr (Ermittl.-Verf.)")
                                     Assert.Equal("198,00 €", frm.PosBetrag(1))
                                     Markieren(frm, 1)
                                     frm.ts_Rechnung_Erhoehen.PerformClick()

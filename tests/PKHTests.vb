@@ -115,4 +115,52 @@ Public Class PKHTests
                                     Testumgebung.Aufrufen(frm, "optWahlanwalt_Click", frm.optWahlanwalt, EventArgs.Empty)
                                 End Sub)
     End Sub
+    <Fact>
+    Public Sub Pflichtverteidiger_Betraege_Erklaerungen_und_Kostenzeilen()
+        Dim strDatei As String = IO.Path.Combine(Testumgebung.Dokumente, "pv.lsr")
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    frm.optPflichtverteidiger.Checked = True
+                                    Testumgebung.Aufrufen(frm, "optPflichtverteidiger_Click", frm.optPflichtverteidiger, EventArgs.Empty)
+                                    GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
+                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
+                                    GebuehrenTests.Knoten_klicken(frm, "Vorbereitendes Verfahren")
+                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4104 Verfahrensgebühr (Ermittl.-Verf.)")
+                                    ' die Beträge des bestellten Verteidigers, nicht erhöhbar oder reduzierbar
+                                    Assert.Equal("192,00 €", frm.PosBetrag(0))
+                                    Assert.Equal("158,40 €", frm.PosBetrag(1))
+                                    GebuehrenTests.Markieren(frm, 1)
+                                    Assert.False(frm.ts_Rechnung_Erhoehen.Enabled)
+                                    Assert.False(frm.ts_Rechnung_Erniedrigen.Enabled)
+                                    ' Erklärungen: 100 € Zahlungen im vorbereitenden Verfahren (§ 58 Abs. 3 RVG)
+                                    Testumgebung.Bedienen(Of frmPVAntrag)(Sub(f)
+                                                                              f.txtZahlungen58V.Text = "100,00"
+                                                                              f.optVorNicht.Checked = True
+                                                                              f.txtBegruendung.Text = "Haftsache"
+                                                                              f.cmdOK.PerformClick()
+                                                                          End Sub)
+                                    Testumgebung.Aufrufen(frm, "cmdPKHErklaerungen_Click", frm.cmdPKHErklaerungen, EventArgs.Empty)
+                                    ' Kostenzeilen und die Anrechnung nach § 58 Abs. 3: Gebühren 350,40 €, Wahlanwalts-Höchstgebühren 432 + 348 €
+                                    Dim lstAnr As New List(Of clsAnrechnung58)
+                                    Dim args As Object() = {frm, 0D, lstAnr}
+                                    Dim lst = CType(GetType(modPKHAntrag).GetMethod("PV_Kostenzeilen", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, args), IEnumerable)
+                                    Dim lstBetraege = lst.Cast(Of Object).Select(Function(a) CDec(a.GetType.GetField("Betrag49").GetValue(a))).ToList
+                                    Assert.Equal({192D, 158.4D, 20D}, lstBetraege)
+                                    Assert.Equal(350.4D, lstAnr.Single.Gebuehren)
+                                    Assert.Equal(780D, lstAnr.Single.Hoechstgebuehren)
+                                    Assert.True(lstAnr.Single.Vorbereitend, "Vorbereitend")
+                                    ' speichern und wieder öffnen
+                                    Testumgebung.Datei_waehlen(strDatei)
+                                    frm.ToolStripMenuItemSpeichernUnter.PerformClick()
+                                    frm.ToolStripButtonNeu.PerformClick()
+                                    Testumgebung.Datei_waehlen(strDatei)
+                                    frm.ToolStripButtonOeffnen.PerformClick()
+                                    Assert.True(frm.optPflichtverteidiger.Checked, "nach dem Öffnen")
+                                    Dim objAntrag = Testumgebung.Feld(Of clsPVAntrag)(frm, "objPVAntrag")
+                                    Assert.Equal(100D, objAntrag.Zahlungen58V)
+                                    Assert.Equal("Haftsache", objAntrag.Begruendung)
+                                    frm.optWahlanwalt.Checked = True
+                                    Testumgebung.Aufrufen(frm, "optWahlanwalt_Click", frm.optWahlanwalt, EventArgs.Empty)
+                                End Sub)
+    End Sub
 End Class

@@ -128,7 +128,7 @@ Public Class RechnungTests
                                     Assert.Equal(3, frm.tabAngelegenheiten.TabCount)
                                     Assert.Equal(0, frm.dgvGebuehren.Rows.Count)
                                     GebuehrenTests.Knoten_klicken(frm, "Vorbereitendes Verfahren")
-                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4104 Verfahrensgebühr vorbereitendes Verfahren")
+                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4104 Verfahrensgebühr (Ermittl.-Verf.)")
                                     frm.tabAngelegenheiten.SelectedIndex = 0
                                     Application.DoEvents()
                                     Assert.StartsWith("VV 4100", frm(0))
