@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Anrechnung auf eine Gebühr (JOBS.md 9): Dialog frmAnrechnung, Zeilen im Hauptfenster, Regeln aus anrechnung.txt
 ''' </summary>
@@ -27,7 +25,6 @@ Public Class AnrechnungTests
 
     <Fact>
     Public Sub Geschaeftsgebuehr_aus_anderer_Angelegenheit_anrechnen()
-        Dim strDatei As String = Path.Combine(Testumgebung.Dokumente, "anrechnung.lsr")
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
                                     ' Angelegenheit I: Geschäftsgebühr 1,3 aus 8.000 €
@@ -57,11 +54,7 @@ Public Class AnrechnungTests
                                     Assert.Equal("abzgl. Geschäftsgebühr Nr. 2300 VV (2,0 aus 8.000,00 €) zur Hälfte, höchstens 0,75, gem. Vorb. 3 Abs. 4 VV", frm(1))
                                     Assert.Equal("-399,75 €", frm.PosBetrag(1))
                                     ' speichern und wieder öffnen
-                                    Testumgebung.Datei_waehlen(strDatei)
-                                    frm.ToolStripMenuItemSpeichernUnter.PerformClick()
-                                    frm.ToolStripButtonNeu.PerformClick()
-                                    Testumgebung.Datei_waehlen(strDatei)
-                                    frm.ToolStripButtonOeffnen.PerformClick()
+                                    Testumgebung.Speichern_und_wieder_oeffnen(frm, "anrechnung.lsr")
                                     frm.tabAngelegenheiten.SelectedIndex = 1
                                     Application.DoEvents()
                                     Assert.Equal("-399,75 €", frm.PosBetrag(1))

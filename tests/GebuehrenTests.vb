@@ -26,6 +26,21 @@ Public Class GebuehrenTests
         Gebuehr_klicken(frm, strText)
     End Sub
 
+    ''' <summary>
+    ''' Trägt wie ein Anwender im Fenster "Gebühr bearbeiten" einen weiteren Auftraggeber (Nr. 1008 VV) für die Gebühr in intZeile ein.
+    ''' </summary>
+    Friend Shared Sub Auftraggeber_erhoehen(frm As frmStrafkosten, intZeile As Integer)
+        ' Der Dialog legt im Bereich "Erhöhung" eine Zeile an und steht in ihrer Anzahl; der Anwender tippt 1.
+        Testumgebung.Bedienen(Of frmPosition)(Sub(f)
+                                                  Dim dgv = Testumgebung.Feld(Of DataGridView)(f, "dgvErhoehung")
+                                                  If dgv.Rows.Count = 0 Then Testumgebung.Feld(Of Button)(f, "btnErhoehungNeu").PerformClick()
+                                                  If dgv.IsCurrentCellInEditMode Then dgv.EditingControl.Text = "1" Else dgv.Rows(0).Cells(0).Value = "1"
+                                                  Testumgebung.Feld(Of Button)(f, "btnOK").PerformClick()
+                                              End Sub)
+        Markieren(frm, intZeile)
+        frm.ts_Rechnung_Auftraggeber.PerformClick()
+    End Sub
+
     Friend Shared Sub Markieren(frm As frmStrafkosten, intZeile As Integer)
         frm.dgvGebuehren.CurrentCell = frm.dgvGebuehren.Rows(intZeile).Cells(1)
         frm.dgvGebuehren.Rows(intZeile).Selected = True

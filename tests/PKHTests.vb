@@ -78,14 +78,7 @@ Public Class PKHTests
                                     PKH_waehlen(frm)
                                     GebuehrenTests.Knoten_klicken(frm, "Erster Rechtszug - Teil 3")
                                     GebuehrenTests.Wertgebuehr_eintragen(frm, "VV 3100 Verfahrensgebühr", "5000")
-                                    Testumgebung.Bedienen(Of frmPosition)(Sub(f)
-                                                                              Dim dgv = Testumgebung.Feld(Of DataGridView)(f, "dgvErhoehung")
-                                                                              If dgv.Rows.Count = 0 Then Testumgebung.Feld(Of Button)(f, "btnErhoehungNeu").PerformClick()
-                                                                              If dgv.IsCurrentCellInEditMode Then dgv.EditingControl.Text = "1" Else dgv.Rows(0).Cells(0).Value = "1"
-                                                                              Testumgebung.Feld(Of Button)(f, "btnOK").PerformClick()
-                                                                          End Sub)
-                                    GebuehrenTests.Markieren(frm, 0)
-                                    frm.ts_Rechnung_Auftraggeber.PerformClick()
+                                    GebuehrenTests.Auftraggeber_erhoehen(frm, 0)
                                     ' Erklärungen: nicht außergerichtlich vertreten, 150 € Vorschuss aus der Staatskasse
                                     Testumgebung.Bedienen(Of frmPKHAntrag)(Sub(f)
                                                                                f.optNichtVertreten.Checked = True
@@ -117,7 +110,6 @@ Public Class PKHTests
     End Sub
     <Fact>
     Public Sub Pflichtverteidiger_Betraege_Erklaerungen_und_Kostenzeilen()
-        Dim strDatei As String = IO.Path.Combine(Testumgebung.Dokumente, "pv.lsr")
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
                                     frm.optPflichtverteidiger.Checked = True
@@ -150,11 +142,7 @@ Public Class PKHTests
                                     Assert.Equal(780D, lstAnr.Single.Hoechstgebuehren)
                                     Assert.True(lstAnr.Single.Vorbereitend, "Vorbereitend")
                                     ' speichern und wieder öffnen
-                                    Testumgebung.Datei_waehlen(strDatei)
-                                    frm.ToolStripMenuItemSpeichernUnter.PerformClick()
-                                    frm.ToolStripButtonNeu.PerformClick()
-                                    Testumgebung.Datei_waehlen(strDatei)
-                                    frm.ToolStripButtonOeffnen.PerformClick()
+                                    Testumgebung.Speichern_und_wieder_oeffnen(frm, "pv.lsr")
                                     Assert.True(frm.optPflichtverteidiger.Checked, "nach dem Öffnen")
                                     Dim objAntrag = Testumgebung.Feld(Of clsPVAntrag)(frm, "objPVAntrag")
                                     Assert.Equal(100D, objAntrag.Zahlungen58V)

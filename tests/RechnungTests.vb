@@ -27,15 +27,7 @@ Public Class RechnungTests
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
                                     GebuehrenTests.Knoten_klicken(frm, "Erster Rechtszug - Teil 3")
                                     GebuehrenTests.Wertgebuehr_eintragen(frm, "VV 3100 Verfahrensgebühr", "5000")
-                                    ' Der Dialog legt im Bereich "Erhöhung" eine Zeile an und steht in ihrer Anzahl; der Anwender tippt 1.
-                                    Testumgebung.Bedienen(Of frmPosition)(Sub(f)
-                                                                              Dim dgv = Testumgebung.Feld(Of DataGridView)(f, "dgvErhoehung")
-                                                                              If dgv.Rows.Count = 0 Then Testumgebung.Feld(Of Button)(f, "btnErhoehungNeu").PerformClick()
-                                                                              If dgv.IsCurrentCellInEditMode Then dgv.EditingControl.Text = "1" Else dgv.Rows(0).Cells(0).Value = "1"
-                                                                              Testumgebung.Feld(Of Button)(f, "btnOK").PerformClick()
-                                                                          End Sub)
-                                    GebuehrenTests.Markieren(frm, 0)
-                                    frm.ts_Rechnung_Auftraggeber.PerformClick()
+                                    GebuehrenTests.Auftraggeber_erhoehen(frm, 0)
                                     Assert.Equal(2, frm.dgvGebuehren.Rows.Count)
                                     Assert.StartsWith("VV 1008 Erhöhung mehrere Auftraggeber", frm(1))
                                     ' 0,3 aus 5.000 € (354,50 €)

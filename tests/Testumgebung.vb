@@ -157,6 +157,19 @@ Friend NotInheritable Class Testumgebung
     End Sub
 
     ''' <summary>
+    ''' Speichert die Rechnung wie ein Anwender unter strName in den Dokumenten, beginnt mit "Neu" eine leere  _
+    ''' und öffnet die gespeicherte Datei wieder.
+    ''' </summary>
+    Friend Shared Sub Speichern_und_wieder_oeffnen(frm As frmStrafkosten, strName As String)
+        Dim strDatei As String = Path.Combine(Dokumente, strName)
+        Datei_waehlen(strDatei)
+        frm.ToolStripMenuItemSpeichernUnter.PerformClick()
+        frm.ToolStripButtonNeu.PerformClick()
+        Datei_waehlen(strDatei)
+        frm.ToolStripButtonOeffnen.PerformClick()
+    End Sub
+
+    ''' <summary>
     ''' Bedient den nächsten Datei-Dialog (Öffnen, Speichern unter) wie ein Anwender: Dateiname  _
     ''' eintragen und bestätigen. Vorschlag erhält den Namen, den das Programm vorgeschlagen hat.
     ''' </summary>

@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Vergütungsvereinbarung (JOBS.md 13): Zeitvergütung, Pauschale, vereinbarte Auslagen, Tätigkeitsliste
 ''' </summary>
@@ -15,7 +13,6 @@ Public Class VereinbarungTests
 
     <Fact>
     Public Sub Vereinbarung_ersetzt_die_gesetzlichen_Gebuehren()
-        Dim strDatei As String = Path.Combine(Testumgebung.Dokumente, "vereinbarung.lsr")
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
                                     GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
@@ -60,11 +57,7 @@ Public Class VereinbarungTests
                                     frm.chkWeitereAuslagenRVG.Checked = False
                                     Assert.Equal("959,14 €", frm.txtSummeTotal.Text)
                                     ' speichern und wieder öffnen
-                                    Testumgebung.Datei_waehlen(strDatei)
-                                    frm.ToolStripMenuItemSpeichernUnter.PerformClick()
-                                    frm.ToolStripButtonNeu.PerformClick()
-                                    Testumgebung.Datei_waehlen(strDatei)
-                                    frm.ToolStripButtonOeffnen.PerformClick()
+                                    Testumgebung.Speichern_und_wieder_oeffnen(frm, "vereinbarung.lsr")
                                     Assert.Equal(1, frm.lvZeitverguetung.Items.Count)
                                     Assert.Equal("959,14 €", frm.txtSummeTotal.Text)
                                     ' verwerfen

@@ -375,13 +375,10 @@ Module Programm
 
     Friend Function Taetigkeiten() As String()
 
-        Dim strDatei As String = IO.Path.Combine(strSystem, "taetigkeiten.txt")
-        Dim lstTaetigkeiten As String() = If(IO.File.Exists(strDatei), IO.File.ReadAllLines(strDatei, Text.Encoding.UTF8), _
-                                                                       modZeitVorgaben.StandardTaetigkeiten)
-        ' Blank lines and lines starting with "#" are dropped. A trailing ellipsis is removed, so
-        ' "Telefonat …" becomes "Telefonat".
-        Return lstTaetigkeiten.Where(Function(z) z.Trim <> "" AndAlso Not z.TrimStart.StartsWith("#")) _
-                        .Select(Function(z) z.Trim.TrimEnd("…"c).TrimEnd).ToArray
+        ' The list is read as in RVG premium (blank lines and lines starting with "#" dropped). A
+        ' trailing ellipsis is removed, so "Telefonat …" becomes "Telefonat".
+        Return modZeitverguetung.Taetigkeiten_laden(IO.Path.Combine(strSystem, "taetigkeiten.txt")) _
+                        .Select(Function(z) z.TrimEnd("…"c).TrimEnd).ToArray
 
     End Function
 

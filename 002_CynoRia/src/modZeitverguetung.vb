@@ -21,11 +21,11 @@ Public Module modZeitverguetung
     End Function
 
     ''' <summary>
-    ''' Tätigkeitsliste aus System\taetigkeiten.txt (UTF-8, je Zeile eine Tätigkeit, "#" für Anmerkungen);  _
-    ''' fehlt die Datei, gelten die Standardtätigkeiten.
+    ''' Tätigkeitsliste aus System\taetigkeiten.txt oder der angegebenen Datei (UTF-8, je Zeile eine Tätigkeit,  _
+    ''' "#" für Anmerkungen); fehlt die Datei, gelten die Standardtätigkeiten.
     ''' </summary>
-    Public Function Taetigkeiten_laden() As List(Of String)
-        Dim strDatei As String = Taetigkeiten_Datei()
+    Public Function Taetigkeiten_laden(Optional ByVal strDatei As String = Nothing) As List(Of String)
+        If strDatei Is Nothing Then strDatei = Taetigkeiten_Datei()
         Dim strZeilen As String() = If(File.Exists(strDatei), File.ReadAllLines(strDatei, Encoding.UTF8), StandardTaetigkeiten)
         ' Anders als in der Zeiterfassung bleibt "…" stehen: es setzt die Schreibmarke an den Anfang.
         Return strZeilen.Where(Function(z) z.Trim <> "" AndAlso Not z.TrimStart.StartsWith("#")).Select(Function(z) z.Trim).ToList

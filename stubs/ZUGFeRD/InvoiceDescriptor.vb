@@ -130,8 +130,8 @@ Namespace s2industries.ZUGFeRD
         ''' Die Rechnung als CII-XML (ZUGFeRD 2.3 / Factur-X, Profil BASIC) schreiben
         ''' </summary>
         Public Sub Save(fileName As String, version As ZUGFeRDVersion, profile As Profile, format As ZUGFeRDFormats)
-            Using w = XmlWriter.Create(fileName, New XmlWriterSettings With {.Indent = True, .Encoding = New Text.UTF8Encoding(False)})
-                Schreiben(w)
+            Using fs As New IO.FileStream(fileName, IO.FileMode.Create)
+                Save(fs)
             End Using
         End Sub
 
