@@ -8,7 +8,7 @@ Public Class DesktopTests
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
                                     frm.ToolStripMain.Items.Find("ToolStripButtonERechnungen", False).Single.PerformClick()
-                                    Assert.EndsWith("E-Rechnungen", Testumgebung.Geoeffnet("explorer.exe"))
+                                    Assert.Matches("E-Rechnungen(.20[0-9][0-9])?$", Testumgebung.Geoeffnet("explorer.exe"))
                                     Assert.True(IO.Directory.Exists(modVariablen.strERechnungsPfad))
                                     frm.ToolStripButtonHilfe.PerformClick()
                                     Assert.Contains("QuanoBex-RVGpremium.pdf", Testumgebung.Geoeffnet("xdg-open"))

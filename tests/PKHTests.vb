@@ -8,6 +8,11 @@ Public Class PKHTests
         Testumgebung.Aufrufen(frm, "optPKH_Click", frm.optPKH, EventArgs.Empty)
     End Sub
 
+    Friend Shared Sub Wahlanwalt_waehlen(frm As frmStrafkosten)
+        frm.optWahlanwalt.Checked = True
+        Testumgebung.Aufrufen(frm, "optWahlanwalt_Click", frm.optWahlanwalt, EventArgs.Empty)
+    End Sub
+
     <Fact>
     Public Sub PKH_zeigt_Regelverguetung_und_Unterschied()
         Testumgebung.Ausfuehren(Sub()

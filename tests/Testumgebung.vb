@@ -252,7 +252,6 @@ Friend NotInheritable Class Testumgebung
             frmHaupt.ToolStripButtonNeu.PerformClick()
         End If
         Application.DoEvents()
-        IO.File.AppendAllText("/tmp/neu.log", "NEU: " & String.Join(" | ", Meldungen) & vbLf)
         Meldungen.Clear()
         Return frmHaupt
     End Function

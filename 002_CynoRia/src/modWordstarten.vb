@@ -173,6 +173,12 @@ Module modWordstarten
         Dim bolVerfuegbar As Boolean = False
         Try
             bolVerfuegbar = (Type.GetTypeFromProgID(strAppId) IsNot Nothing)
+        Catch ex As NotImplementedException
+            ' Ohne COM-Registrierung (Mono) gilt eine Klasse des Programms mit dieser ProgId als installiert
+            Try
+                bolVerfuegbar = (CreateObject(strAppId) IsNot Nothing)
+            Catch
+            End Try
         Catch
             bolVerfuegbar = False
         End Try
@@ -814,7 +820,26 @@ err_OO:
     ''' Das fertige Dokument als PDF ausgeben und die E-Rechnung (ZUGFeRD) daraus erstellen
     ''' </summary>
     Friend Sub EPdfErzeugen(ByVal doc As Object, ByVal oServiceManager As Object, ByVal bolLibreOffice As Boolean)
-        Throw New NotImplementedException("[9/10]")
+        ' E-Rechnungsdaten bereitet Rechnung_erstellen nur für Rechnung und Vorschussrechnung vor
+        If ZugferdDaten Is Nothing OrElse ZugferdListe Is Nothing Then Exit Sub
+        Try
+            ' Dokument zunächst als einfaches PDF in den DOC-Ordner ausgeben
+            Dim strPdf As String = strStrafkostenDocPfad & "straftemp.pdf"
+            If bolLibreOffice Then
+                Dim objFilter As Object = oServiceManager.Bridge_GetStruct("com.sun.star.beans.PropertyValue")
+                objFilter.Name = "FilterName"
+                objFilter.Value = "writer_pdf_Export"
+                doc.storeToURL(Replace("file:///" & strPdf, "\", "/"), New Object() {objFilter})
+            Else
+                ' 17 = wdExportFormatPDF
+                doc.ExportAsFixedFormat(OutputFileName:=strPdf, ExportFormat:=17)
+            End If
+            ' E-Rechnung im Jahresordner, benannt nach Käufer und Rechnungsnummer
+            Dim strZiel As String = Pfad_ERechnungen(ZugferdDaten.Rechnungsdatum.Year) & Dateiname_bilden(strKaeuferNachVorname, ZugferdDaten.Rechnungsnummer, ".pdf")
+            Call New ZugferdManager().ErstelleZugferdPdf(strPdf, strZiel, ZugferdDaten, ZugferdListe)
+        Catch ex As Exception
+            MsgBox("Die E-Rechnung (ZUGFeRD) konnte nicht erstellt werden:" & vbCrLf & ex.Message, MsgBoxStyle.Information, "QuanoBex RVG premium: E-Rechnung")
+        End Try
     End Sub
 
 End Module

@@ -1,0 +1,149 @@
+Imports System.IO
+Imports System.Xml.Linq
+
+''' <summary>
+''' Ausgabe an Word und LibreOffice (JOBS.md 27-32, 36, 37), gelesen aus dem Dokument, das der  _
+''' Ersatz der Textverarbeitung (stubs/Textverarbeitung) erhalten hat
+''' </summary>
+Public Class TextverarbeitungTests
+
+    ''' <summary>Verkäufer, Empfänger, Zeichen und eine Gebühr wie ein Anwender eingeben</summary>
+    Friend Shared Sub Rechnung_eingeben(frm As frmStrafkosten, strTextverarbeitung As String)
+        modVariablen.strAuswahlTextverarbeitung = strTextverarbeitung
+        modVariablen.strVorlage = If(strTextverarbeitung = "word", "Rechnungsvorlage.dotx", "Rechnungsvorlage.ott")
+        modVariablen.ZF_Name = "Kanzlei Muster" : modVariablen.ZF_Strasse = "Hauptstraße 1"
+        modVariablen.ZF_PLZ = "10115" : modVariablen.ZF_Ort = "Berlin"
+        modVariablen.ZF_UStId = "DE123456789" : modVariablen.ZF_Iban = "DE02 1203 0000 0000 2020 51"
+        frm.txtKaeufer_Name.Text = "Alpha GmbH"
+        frm.txtKaeufer_Strasse.Text = "Ring 5"
+        frm.txtKaeufer_PLZ.Text = "20095"
+        frm.txtKaeufer_Ort.Text = "Hamburg"
+        frm.txtGeschaeftszeichen.Text = "12 Js 34/26"
+        GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
+        GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
+    End Sub
+
+    ''' <summary>Das zuletzt angelegte Dokument der gewählten Textverarbeitung</summary>
+    Friend Shared Function Letztes_Dokument() As clsDokument
+        If modVariablen.strAuswahlTextverarbeitung = "word" Then Return WordAnwendung.Alle.Last.Modell
+        Return LODesktop.Desktop.Dokumente.Last.Modell
+    End Function
+
+    Friend Shared Function Textmarke(m As clsDokument, strName As String) As String
+        Return m.Bereichstext(m.Textmarke(strName).Bereich).Replace(vbCrLf, vbCr)
+    End Function
+
+    Private Shared Function Nummer(strNr As String) As Integer
+        Return CInt(Text.RegularExpressions.Regex.Match(strNr, "[0-9]+").Value)
+    End Function
+
+    <Theory>
+    <InlineData("word")>
+    <InlineData("oo")>
+    Public Sub Rechnung_im_Standardbriefkopf(strTextverarbeitung As String)
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    Rechnung_eingeben(frm, strTextverarbeitung)
+                                    Dim strNr = frm.txtRNautomatisch.Text
+                                    frm.ToolStripMenuItemStandardbriefkopf.PerformClick()
+                                    Dim m = Letztes_Dokument()
+                                    Assert.Equal(frm.Anschrift.Replace(vbCrLf, vbCr), Textmarke(m, "Adressat"))
+                                    Assert.Equal("12 Js 34/26", Textmarke(m, "Geschaeftsnummer"))
+                                    Assert.StartsWith("Rechn.-Nr.:" & vbTab & strNr & vbLf, Textmarke(m, "Rechnungsnummer"))
+                                    Assert.Contains("VV 4100 Grundgebühr", m.Text)
+                                    Assert.Contains(frm.txtSummeTotal.Text.Replace(" €", ""), m.Text)
+                                    ' die vergebene Nummer steht in Rechnungsnummer.dat, das Hauptfenster bietet die nächste an
+                                    Assert.Equal(Nummer(strNr), CInt(File.ReadAllText(strStrafkostenAllgemeinPfad & "Rechnungsnummer.dat").Trim))
+                                    Assert.Equal(Nummer(strNr) + 1, Nummer(frm.txtRNautomatisch.Text))
+                                    Assert.Empty(Testumgebung.Meldungen)
+                                    ' die E-Rechnung im Jahresordner: das PDF des Dokuments mit der CII-XML
+                                    Dim strERechnung = Path.Combine(modVariablen.strERechnungsPfad, CStr(Today.Year), "Alpha GmbH_" & strNr.Replace("/", "_") & ".pdf")
+                                    Using pdf = PdfSharp.Pdf.IO.PdfReader.Open(strERechnung, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+                                        Assert.True(pdf.PageCount >= 1)
+                                        Dim dicSpez = CType(pdf.Internals.Catalog.Elements.GetArray("/AF").Elements.GetReference(0).Value, PdfSharp.Pdf.PdfDictionary)
+                                        Dim dicDatei = CType(dicSpez.Elements.GetDictionary("/EF").Elements.GetReference("/F").Value, PdfSharp.Pdf.PdfDictionary)
+                                        Dim x = XDocument.Parse(Text.Encoding.UTF8.GetString(dicDatei.Stream.UnfilteredValue))
+                                        Assert.Equal("309.40", x.Descendants.First(Function(e) e.Name.LocalName = "GrandTotalAmount").Value)
+                                    End Using
+                                End Sub)
+    End Sub
+
+    Private Shared Function Zeile(m As clsDokument, intZeile As Integer) As String
+        Return String.Join(";", m.Tabellen.Single.Zeilen(intZeile - 1))
+    End Function
+
+    Private Shared Function Angekreuzt(m As clsDokument) As String()
+        Return m.Kaestchen.Where(Function(k) k.Checked AndAlso m.Bereichstext(k.Bereich) = k.CheckedState).Select(Function(k) k.Tag).ToArray
+    End Function
+
+    <Theory>
+    <InlineData("word")>
+    <InlineData("oo")>
+    Public Sub PKH_Antrag_im_Formular(strTextverarbeitung As String)
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    modVariablen.strAuswahlTextverarbeitung = strTextverarbeitung
+                                    PKHTests.PKH_waehlen(frm)
+                                    GebuehrenTests.Knoten_klicken(frm, "Erster Rechtszug - Teil 3")
+                                    GebuehrenTests.Wertgebuehr_eintragen(frm, "VV 3100 Verfahrensgebühr", "5000")
+                                    frm.txtPartei1.Text = "Meier"
+                                    frm.txtPartei2.Text = "Schulze"
+                                    Testumgebung.Bedienen(Of frmPKHAntrag)(Sub(f)
+                                                                               f.optNichtVertreten.Checked = True
+                                                                               f.txtVorschuesse47.Text = "150,00"
+                                                                               f.cmdOK.PerformClick()
+                                                                           End Sub)
+                                    frm.ToolStripMenuItemPKHAntrag.PerformClick()
+                                    Dim m = Letztes_Dokument()
+                                    Assert.Equal("Meier", Textmarke(m, "Partei1"))
+                                    Assert.Equal("Schulze", Textmarke(m, "Partei2"))
+                                    Assert.Equal({"Z58_nicht", "V47_Betrag", "BH_nicht", "NichtVertreten"}, Angekreuzt(m))
+                                    Assert.Equal("150,00", Textmarke(m, "V47_Betrag"))
+                                    ' § 49 RVG neben der Regelvergütung, darunter die Pauschale 7002
+                                    Assert.Equal("Verfahrensgebühr (1,3);3100;5.000,00;403,00;460,85", Zeile(m, 2))
+                                    Assert.StartsWith("Entgelte für Post- und Telekommu", Zeile(m, 3))
+                                    Assert.EndsWith(";7002;;20,00;20,00", Zeile(m, 3))
+                                    Assert.Equal("423,00", Textmarke(m, "Summe_n49"))
+                                    Assert.Equal("480,85", Textmarke(m, "Summe_Regel"))
+                                    Assert.Equal("503,37", Textmarke(m, "Brutto_n49"))
+                                    PKHTests.Wahlanwalt_waehlen(frm)
+                                End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("word")>
+    <InlineData("oo")>
+    Public Sub PV_Antrag_im_Formular_mit_Anrechnung_nach_58(strTextverarbeitung As String)
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    modVariablen.strAuswahlTextverarbeitung = strTextverarbeitung
+                                    frm.optPflichtverteidiger.Checked = True
+                                    Testumgebung.Aufrufen(frm, "optPflichtverteidiger_Click", frm.optPflichtverteidiger, EventArgs.Empty)
+                                    GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
+                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
+                                    GebuehrenTests.Knoten_klicken(frm, "Vorbereitendes Verfahren")
+                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4104 Verfahrensgebühr (Ermittl.-Verf.)")
+                                    frm.txtPartei1.Text = "Meier"
+                                    frm.txtPartei2.Text = "Diebstahl"
+                                    Testumgebung.Bedienen(Of frmPVAntrag)(Sub(f)
+                                                                              f.txtZahlungen58V.Text = "100,00"
+                                                                              f.optVorNicht.Checked = True
+                                                                              f.cmdOK.PerformClick()
+                                                                          End Sub)
+                                    frm.ToolStripMenuItemPKHAntrag.PerformClick()
+                                    Dim m = Letztes_Dokument()
+                                    Assert.Equal("Meier", Textmarke(m, "Beschuldigter"))
+                                    Assert.Equal("Diebstahl", Textmarke(m, "Tatvorwurf"))
+                                    Assert.Contains("Z58V_Betrag", Angekreuzt(m))
+                                    Assert.Contains("Vor_nicht", Angekreuzt(m))
+                                    Assert.Equal("100,00", Textmarke(m, "Z58V_Betrag"))
+                                    Assert.Equal("Grundgebühr;4100;192,00", Zeile(m, 2))
+                                    Assert.Equal("370,40", Textmarke(m, "Summe_EUR"))
+                                    ' der Hinweis nach § 58 Abs. 3 RVG steht unter der Kostentabelle
+                                    Dim intHinweis = m.Text.IndexOf("Hinweis: Anrechnung von Vorschüssen und Zahlungen nach § 58 Abs. 3 RVG")
+                                    Assert.True(intHinweis >= m.Tabellen.Single.Stelle.Pos AndAlso intHinweis < m.Text.IndexOf("Summe:"), "Hinweis unter der Tabelle")
+                                    PKHTests.Wahlanwalt_waehlen(frm)
+                                End Sub)
+    End Sub
+
+End Class
