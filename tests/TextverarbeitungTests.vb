@@ -102,7 +102,7 @@ Public Class TextverarbeitungTests
                                     ' § 49 RVG neben der Regelvergütung, darunter die Pauschale 7002
                                     Assert.Equal("Verfahrensgebühr (1,3);3100;5.000,00;403,00;460,85", Zeile(m, 2))
                                     Assert.StartsWith("Entgelte für Post- und Telekommu", Zeile(m, 3))
-                                    Assert.EndsWith(";7002;;20,00;20,00", Zeile(m, 3))
+                                    Assert.EndsWith(";Pauschale 7002;;20,00;20,00", Zeile(m, 3))
                                     Assert.Equal("423,00", Textmarke(m, "Summe_n49"))
                                     Assert.Equal("480,85", Textmarke(m, "Summe_Regel"))
                                     Assert.Equal("503,37", Textmarke(m, "Brutto_n49"))
