@@ -146,4 +146,136 @@ Public Class TextverarbeitungTests
                                 End Sub)
     End Sub
 
+    ''' <summary>Ein eigener Briefkopf ohne Textmarken, wie ihn ein Anwender in bdVorlagen ablegt</summary>
+    Private Shared Sub Briefkopf_ohne_Textmarken(strDatei As String)
+        Dim bolWord = strDatei.EndsWith(".dotx")
+        Using z = IO.Compression.ZipFile.Open(strDatei, IO.Compression.ZipArchiveMode.Create)
+            Using w As New StreamWriter(z.CreateEntry(If(bolWord, "word/document.xml", "content.xml")).Open)
+                w.Write(If(bolWord, "<w:document xmlns:w=""http://schemas.openxmlformats.org/wordprocessingml/2006/main""><w:body><w:p><w:r><w:t>Kurzbrief</w:t></w:r></w:p></w:body></w:document>",
+                                    "<office:document-content xmlns:office=""urn:oasis:names:tc:opendocument:xmlns:office:1.0"" xmlns:text=""urn:oasis:names:tc:opendocument:xmlns:text:1.0""><office:body><office:text><text:p>Kurzbrief</text:p></office:text></office:body></office:document-content>"))
+            End Using
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("word")>
+    <InlineData("oo")>
+    Public Sub Briefkopf_ohne_Textmarken_waehlen_und_Rechnung_am_Ende(strTextverarbeitung As String)
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    Rechnung_eingeben(frm, strTextverarbeitung)
+                                    Dim strKurzbrief = "Kurzbrief" & If(strTextverarbeitung = "word", ".dotx", ".ott")
+                                    Briefkopf_ohne_Textmarken(Path.Combine(strStrafkostenVorlagenPfad, strKurzbrief))
+                                    ' Briefkopf wählen: die Liste lädt beim Klick neu
+                                    Testumgebung.Aufrufen(frm, "ToolStripComboBoxVorlageAendern_Click", frm.ToolStripComboBoxVorlageAendern, EventArgs.Empty)
+                                    Assert.Contains("Rechnungsvorlage" & Path.GetExtension(strKurzbrief), frm.ToolStripComboBoxVorlageAendern.Items.Cast(Of String))
+                                    frm.ToolStripComboBoxVorlageAendern.SelectedItem = strKurzbrief
+                                    Assert.Equal(strKurzbrief, modVariablen.strVorlage)
+                                    frm.ToolStripMenuItemStandardbriefkopf.PerformClick()
+                                    Dim m = Letztes_Dokument()
+                                    Assert.Contains("fehlen die Textmarken: Adressat, Geschaeftsnummer, Rechnungsnummer, Berechnung.", Testumgebung.Meldungen.Single)
+                                    ' die Nummer steht an der Einfügestelle, die Berechnung am Ende hinter dem Briefkopf
+                                    Assert.StartsWith("  /  Rechn.-Nr.:", m.Text)
+                                    Assert.True(m.Text.IndexOf("Kurzbrief") < m.Text.IndexOf("Rechtsanwaltsvergütung"))
+                                    Assert.Contains("Rechn.-Nr.:", m.Text)
+                                    File.Delete(Path.Combine(strStrafkostenVorlagenPfad, strKurzbrief))
+                                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Rechnungsnummer_folgt_einer_hoeheren_in_der_Datei()
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    Rechnung_eingeben(frm, "word")
+                                    ' ein anderer Arbeitsplatz hat inzwischen die Nummer 41 vergeben
+                                    File.WriteAllText(strStrafkostenAllgemeinPfad & "Rechnungsnummer.dat", "41")
+                                    frm.ToolStripMenuItemStandardbriefkopf.PerformClick()
+                                    Assert.Contains("0042", Textmarke(Letztes_Dokument(), "Rechnungsnummer"))
+                                    Assert.Equal("42", File.ReadAllText(strStrafkostenAllgemeinPfad & "Rechnungsnummer.dat").Trim)
+                                    Assert.Equal(43, Nummer(frm.txtRNautomatisch.Text))
+                                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Vorschau_bearbeiten_und_ausgeben()
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    Rechnung_eingeben(frm, "word")
+                                    frm.ToolStripMenuItemVorschau.PerformClick()
+                                    Dim f = Global.CynoRia.My.MyProject.Forms.frmRechnung
+                                    Assert.True(f.Visible)
+                                    f.rtfAdressat.Text = "Alpha GmbH" & vbLf & "Buchhaltung" & vbLf & "Ring 5" & vbLf & "20095 Hamburg"
+                                    f.txtGeschaeftsnummer.Text = "99 Js 1/26"
+                                    f.rtfRechnungsinhalt.AppendText(vbLf & "Zusatz: Akteneinsicht")
+                                    f.cmdRechnungErstellen.PerformClick()
+                                    Dim m = Letztes_Dokument()
+                                    Assert.Equal("Alpha GmbH" & vbLf & "Buchhaltung" & vbLf & "Ring 5" & vbLf & "20095 Hamburg", Textmarke(m, "Adressat"))
+                                    Assert.Equal("99 Js 1/26", Textmarke(m, "Geschaeftsnummer"))
+                                    Assert.Contains("Zusatz: Akteneinsicht", m.Text)
+                                    Assert.True(f.IsDisposed)
+                                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Briefkopf_bearbeiten_und_Rechnung_in_das_offene_Dokument_LibreOffice()
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    Rechnung_eingeben(frm, "oo")
+                                    frm.tsBriefkopfBearbeiten.PerformClick()
+                                    Dim m = Letztes_Dokument()
+                                    ' die Vorlage selbst, nicht ein neues Dokument nach ihr
+                                    Assert.Equal("Rechnungsvorlage.ott", m.Name)
+                                    Dim intAnzahl = LODesktop.Desktop.Dokumente.Count
+                                    frm.ToolStripMenuItemInOffenesDokumentEinfuegen.PerformClick()
+                                    Assert.Equal(intAnzahl, LODesktop.Desktop.Dokumente.Count)
+                                    ' an der Cursorstelle, dem Textanfang
+                                    Assert.True(m.Text.IndexOf("Rechtsanwaltsvergütung") < m.Text.IndexOf("Kanzlei"))
+                                    Assert.Contains("309,40 €", m.Text)
+                                    Assert.Empty(Testumgebung.Meldungen)
+                                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Briefkopf_bearbeiten_Word_und_kein_laufendes_Word_zum_Einfuegen()
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    Rechnung_eingeben(frm, "word")
+                                    frm.tsBriefkopfBearbeiten.PerformClick()
+                                    Assert.Equal("Rechnungsvorlage", Letztes_Dokument().Name)
+                                    ' GetObject findet hier kein laufendes Word
+                                    frm.ToolStripMenuItemInOffenesDokumentEinfuegen.PerformClick()
+                                    Assert.Contains("Es ist kein Dokument geöffnet", Testumgebung.Meldungen.Single)
+                                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Rechnung_aus_der_Mandatsverwaltung_zum_Mandat_gespeichert()
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    Rechnung_eingeben(frm, "word")
+                                    frm.txtKaeufer_Name.Text = ""
+                                    Process.Start("bash", """" & Path.Combine(Testumgebung.Wurzel, "stubs", "mandatsverwaltung", "einrichten.sh") & """ """ & Testumgebung.Dokumente & """").WaitForExit()
+                                    ' wie nach einem Neustart, der bdmandate.ini findet
+                                    frm.ToolStripMenuItemMandatsverwaltung.Enabled = True
+                                    Dim intSync = modVariablen.intMandatSync
+                                    Testumgebung.Bedienen(Of frmMandat_Rechnungsauswahl)(Sub(f)
+                                                                                            f.rbStandardbriefkopf.Checked = True
+                                                                                            f.OK_Button.PerformClick()
+                                                                                        End Sub)
+                                    Testumgebung.Bedienen(Of frmMandatsauswahl)(Sub(f)
+                                                                                    Assert.Equal("12-26 Alpha", f.tvMandate.SelectedNode.Text)
+                                                                                    f.lvBeteiligte.Items(0).Selected = True
+                                                                                    f.btnZumMandatSpeichern.PerformClick()
+                                                                                End Sub)
+                                    frm.ToolStripMenuItemMandatsverwaltung.PerformClick()
+                                    Assert.Equal(intSync, modVariablen.intMandatSync)
+                                    Dim m = Letztes_Dokument()
+                                    Assert.Equal("Alpha GmbH" & vbCr & "Ring 5" & vbCr & "20095 Hamburg", Textmarke(m, "Adressat"))
+                                    Dim strForderung = File.ReadAllLines(Path.Combine(Testumgebung.Dokumente, "Mandatsverwaltung", "Allgemein", "rechner.dat"), Text.Encoding.GetEncoding(1252)).Last
+                                    Assert.StartsWith("12-26 Alpha" & vbTab & "GmbH, Alpha" & vbTab, strForderung)
+                                    Assert.Contains(vbTab & "309,40" & vbTab, strForderung)
+                                    Assert.Contains("309,40 €", m.Text)
+                                End Sub)
+    End Sub
+
 End Class
