@@ -278,4 +278,19 @@ Public Class TextverarbeitungTests
                                 End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Ohne_Verkaeuferdaten_Meldung_und_keine_E_Rechnung()
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    Rechnung_eingeben(frm, "word")
+                                    modVariablen.ZF_Iban = ""
+                                    Dim strNr = frm.txtRNautomatisch.Text
+                                    frm.ToolStripMenuItemStandardbriefkopf.PerformClick()
+                                    Assert.Contains("Die Daten für die E-Rechnung", Testumgebung.Meldungen.Single)
+                                    ' das Dokument entsteht, die E-Rechnung nicht
+                                    Assert.Contains("309,40 €", Letztes_Dokument().Text)
+                                    Assert.False(File.Exists(Path.Combine(modVariablen.strERechnungsPfad, CStr(Today.Year), "Alpha GmbH_" & strNr.Replace("/", "_") & ".pdf")))
+                                End Sub)
+    End Sub
+
 End Class

@@ -19,6 +19,7 @@ Public Class frmAnzeige
         txtInhalt.Text = String.Join(vbCrLf & New String("-"c, 70) & vbCrLf,
             docs.Select(Function(d) "[" & d.Name & "]" & vbCr & vbCr & d.Anzeigetext).ToArray).Replace(vbLf, vbCr).Replace(vbCr, vbCrLf)
         If Not Visible Then Show()
+        txtInhalt.Select(0, 0)
         BringToFront()
     End Sub
 End Class
