@@ -78,8 +78,11 @@ Public Class clsDokument
             If s Is Nothing Then Continue For
             If s.Pos > intB OrElse (s.Pos = intB AndAlso intB > intA) Then
                 s.Pos += intDelta
-            ElseIf s.Pos >= intA AndAlso s.Pos <= intB AndAlso (s.Pos > intA OrElse s.bolEnde) Then
+            ElseIf s.Pos > intA AndAlso s.Pos < intB Then
                 s.Pos = If(s.bolEnde, intA + strNeu.Length, intA)
+            ElseIf s.Pos = intA AndAlso intA = intB AndAlso s.bolEnde Then
+                ' Einfügen genau an einer Endstelle: der Text gehört zum Bereich davor
+                s.Pos += strNeu.Length
             End If
         Next
     End Sub
@@ -179,8 +182,8 @@ Public Class clsDokument
 
         Private Sub Element(e As XElement)
             Select Case e.Name
-                Case W + "t", W + "delText"
-                    If e.Name = W + "t" Then sb.Append(e.Value)
+                Case W + "t"
+                    sb.Append(e.Value)
                 Case W + "tab", TXT + "tab"
                     sb.Append(vbTab)
                 Case W + "br", TXT + "line-break"

@@ -18,13 +18,12 @@ Public Class LOServiceManager
         Throw New COMException("Unbekannter Dienst: " & ServiceSpecifier)
     End Function
     Public Function Bridge_GetStruct(strTyp As String) As LOStruktur
-        Return New LOStruktur With {.Typ = strTyp}
+        Return New LOStruktur
     End Function
 End Class
 
 ''' <summary>PropertyValue und TabStop</summary>
 Public Class LOStruktur
-    Public Property Typ As String
     Public Property Name As String
     Public Property Value As Object
     Public Property Position As Integer
@@ -167,9 +166,6 @@ Public Class LOText
     End Function
     Public Function createTextCursorByRange(aTextPosition As LOBereich) As LOBereich
         Return New LOBereich(dok, aTextPosition.Kopie)
-    End Function
-    Public Function getStart() As LOBereich
-        Return createTextCursor()
     End Function
     Public Function getEnd() As LOBereich
         Return New LOBereich(dok, dok.Modell.Bereich(dok.Modell.Text.Length, dok.Modell.Text.Length))
