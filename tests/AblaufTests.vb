@@ -30,8 +30,9 @@ Public Class AblaufTests
                                     frm.optVorschussrechnung.Checked = True
                                     Testumgebung.Aufrufen(frm, "optVorschussrechnung_Click", frm.optVorschussrechnung, EventArgs.Empty)
                                     Assert.True(frm.optRNautomatisch.Checked)
-                                    ' Rechnungsnummer.dat hält die zuletzt vergebene Nummer 0.
-                                    Assert.Equal("0001/" & Format(Today, "yy"), frm.txtRNautomatisch.Text)
+                                    ' Rechnungsnummer.dat hält die zuletzt vergebene Nummer (im Datensatz 0).
+                                    Dim intLetzte = CInt(File.ReadAllText(strStrafkostenAllgemeinPfad & "Rechnungsnummer.dat").Trim)
+                                    Assert.Equal(Format(intLetzte + 1, "0000") & "/" & Format(Today, "yy"), frm.txtRNautomatisch.Text)
                                     GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
                                     GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
                                     Assert.StartsWith("Für meine Tätigkeiten erlaube ich mir den folgenden Vorschuss", modTextbausteine.Baustein(frm.Rechnungsart_Kennung()))
@@ -48,6 +49,8 @@ Public Class AblaufTests
                                     Einsteiger.An = False
                                     Einsteiger.An = True
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    ' eine Gebührenliste, keine Auslagenansicht eines früheren Tests
+                                    GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
                                     ' wie nach dem Einschalten in den Einstellungen
                                     frm.Einsteiger_neu_einlesen()
                                     Assert.True(frm.karteSchritt1.Visible)
