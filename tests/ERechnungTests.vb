@@ -31,14 +31,7 @@ Public Class ERechnungTests
     Public Sub Summen_und_Steuern_der_XML_gleich_denen_der_Rechnung()
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
-                                    ' Daten des Verkäufers (Einstellungen, Abschnitt [Zugferd])
-                                    modVariablen.ZF_Name = "Kanzlei Muster" : modVariablen.ZF_Strasse = "Hauptstraße 1"
-                                    modVariablen.ZF_PLZ = "10115" : modVariablen.ZF_Ort = "Berlin"
-                                    modVariablen.ZF_UStId = "DE123456789" : modVariablen.ZF_Iban = "DE02 1203 0000 0000 2020 51"
-                                    frm.txtKaeufer_Name.Text = "Alpha GmbH"
-                                    frm.txtKaeufer_Strasse.Text = "Ring 5"
-                                    frm.txtKaeufer_PLZ.Text = "20095"
-                                    frm.txtKaeufer_Ort.Text = "Hamburg"
+                                    TextverarbeitungTests.Verkaeufer_und_Kaeufer_eingeben(frm)
                                     frm.optRNmanuell.Checked = True
                                     frm.txtRNmanuell.Text = "7/26"
                                     GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")

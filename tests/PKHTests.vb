@@ -8,6 +8,16 @@ Public Class PKHTests
         Testumgebung.Aufrufen(frm, "optPKH_Click", frm.optPKH, EventArgs.Empty)
     End Sub
 
+    ''' <summary>Pflichtverteidigung mit Grundgebühr und Verfahrensgebühr im Ermittlungsverfahren</summary>
+    Friend Shared Sub Pflichtverteidiger_mit_4100_und_4104(frm As frmStrafkosten)
+        frm.optPflichtverteidiger.Checked = True
+        Testumgebung.Aufrufen(frm, "optPflichtverteidiger_Click", frm.optPflichtverteidiger, EventArgs.Empty)
+        GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
+        GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
+        GebuehrenTests.Knoten_klicken(frm, "Vorbereitendes Verfahren")
+        GebuehrenTests.Gebuehr_klicken(frm, "VV 4104 Verfahrensgebühr (Ermittl.-Verf.)")
+    End Sub
+
     Friend Shared Sub Wahlanwalt_waehlen(frm As frmStrafkosten)
         frm.optWahlanwalt.Checked = True
         Testumgebung.Aufrufen(frm, "optWahlanwalt_Click", frm.optWahlanwalt, EventArgs.Empty)
@@ -34,8 +44,7 @@ Public Class PKHTests
                                     GebuehrenTests.Gebuehr_klicken(frm, "VV 2300 Geschäftsgebühr")
                                     Assert.Equal(1, frm.dgvGebuehren.Rows.Count)
                                     Assert.Contains("Prozesskostenhilfe nicht abgerechnet werden", Testumgebung.Meldungen.Last)
-                                    frm.optWahlanwalt.Checked = True
-                                    Testumgebung.Aufrufen(frm, "optWahlanwalt_Click", frm.optWahlanwalt, EventArgs.Empty)
+                                    Wahlanwalt_waehlen(frm)
                                     Assert.Equal("460,85 €", frm.PosBetrag(0))
                                     Assert.False(frm.lblRegelverguetung.Visible)
                                 End Sub)
@@ -109,20 +118,14 @@ Public Class PKHTests
                                     Assert.Equal(1, objAntrag.Vertretung)
                                     Assert.Equal("Umfangreiche Beweisaufnahme", objAntrag.Begruendung)
                                     Assert.Equal(3, Kostenzeilen(frm).Count)
-                                    frm.optWahlanwalt.Checked = True
-                                    Testumgebung.Aufrufen(frm, "optWahlanwalt_Click", frm.optWahlanwalt, EventArgs.Empty)
+                                    Wahlanwalt_waehlen(frm)
                                 End Sub)
     End Sub
     <Fact>
     Public Sub Pflichtverteidiger_Betraege_Erklaerungen_und_Kostenzeilen()
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
-                                    frm.optPflichtverteidiger.Checked = True
-                                    Testumgebung.Aufrufen(frm, "optPflichtverteidiger_Click", frm.optPflichtverteidiger, EventArgs.Empty)
-                                    GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
-                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
-                                    GebuehrenTests.Knoten_klicken(frm, "Vorbereitendes Verfahren")
-                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4104 Verfahrensgebühr (Ermittl.-Verf.)")
+                                    Pflichtverteidiger_mit_4100_und_4104(frm)
                                     ' die Beträge des bestellten Verteidigers, nicht erhöhbar oder reduzierbar
                                     Assert.Equal("192,00 €", frm.PosBetrag(0))
                                     Assert.Equal("158,40 €", frm.PosBetrag(1))
@@ -152,8 +155,7 @@ Public Class PKHTests
                                     Dim objAntrag = Testumgebung.Feld(Of clsPVAntrag)(frm, "objPVAntrag")
                                     Assert.Equal(100D, objAntrag.Zahlungen58V)
                                     Assert.Equal("Haftsache", objAntrag.Begruendung)
-                                    frm.optWahlanwalt.Checked = True
-                                    Testumgebung.Aufrufen(frm, "optWahlanwalt_Click", frm.optWahlanwalt, EventArgs.Empty)
+                                    Wahlanwalt_waehlen(frm)
                                 End Sub)
     End Sub
 End Class

@@ -81,8 +81,7 @@ Public Class RechnungTests
                                     Testumgebung.Aufrufen(frm, "optPflichtverteidiger_Click", frm.optPflichtverteidiger, EventArgs.Empty)
                                     Assert.Equal("192,00 €", frm.PosBetrag(0))
                                     Assert.False(frm.ts_Rechnung_Erhoehen.Enabled AndAlso frm.ts_Rechnung_Erniedrigen.Enabled)
-                                    frm.optWahlanwalt.Checked = True
-                                    Testumgebung.Aufrufen(frm, "optWahlanwalt_Click", frm.optWahlanwalt, EventArgs.Empty)
+                                    PKHTests.Wahlanwalt_waehlen(frm)
                                     Assert.Equal("240,00 €", frm.PosBetrag(0))
                                 End Sub)
     End Sub

@@ -11,6 +11,14 @@ Public Class TextverarbeitungTests
     Friend Shared Sub Rechnung_eingeben(frm As frmStrafkosten, strTextverarbeitung As String)
         modVariablen.strAuswahlTextverarbeitung = strTextverarbeitung
         modVariablen.strVorlage = If(strTextverarbeitung = "word", "Rechnungsvorlage.dotx", "Rechnungsvorlage.ott")
+        Verkaeufer_und_Kaeufer_eingeben(frm)
+        frm.txtGeschaeftszeichen.Text = "12 Js 34/26"
+        GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
+        GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
+    End Sub
+
+    ''' <summary>Daten des Verkäufers (Einstellungen, Abschnitt [Zugferd]) und den Empfänger eingeben</summary>
+    Friend Shared Sub Verkaeufer_und_Kaeufer_eingeben(frm As frmStrafkosten)
         modVariablen.ZF_Name = "Kanzlei Muster" : modVariablen.ZF_Strasse = "Hauptstraße 1"
         modVariablen.ZF_PLZ = "10115" : modVariablen.ZF_Ort = "Berlin"
         modVariablen.ZF_UStId = "DE123456789" : modVariablen.ZF_Iban = "DE02 1203 0000 0000 2020 51"
@@ -18,9 +26,6 @@ Public Class TextverarbeitungTests
         frm.txtKaeufer_Strasse.Text = "Ring 5"
         frm.txtKaeufer_PLZ.Text = "20095"
         frm.txtKaeufer_Ort.Text = "Hamburg"
-        frm.txtGeschaeftszeichen.Text = "12 Js 34/26"
-        GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
-        GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
     End Sub
 
     ''' <summary>Das zuletzt angelegte Dokument der gewählten Textverarbeitung</summary>
@@ -117,12 +122,7 @@ Public Class TextverarbeitungTests
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
                                     modVariablen.strAuswahlTextverarbeitung = strTextverarbeitung
-                                    frm.optPflichtverteidiger.Checked = True
-                                    Testumgebung.Aufrufen(frm, "optPflichtverteidiger_Click", frm.optPflichtverteidiger, EventArgs.Empty)
-                                    GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
-                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
-                                    GebuehrenTests.Knoten_klicken(frm, "Vorbereitendes Verfahren")
-                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4104 Verfahrensgebühr (Ermittl.-Verf.)")
+                                    PKHTests.Pflichtverteidiger_mit_4100_und_4104(frm)
                                     frm.txtPartei1.Text = "Meier"
                                     frm.txtPartei2.Text = "Diebstahl"
                                     Testumgebung.Bedienen(Of frmPVAntrag)(Sub(f)

@@ -826,10 +826,7 @@ err_OO:
             ' Dokument zunächst als einfaches PDF in den DOC-Ordner ausgeben
             Dim strPdf As String = strStrafkostenDocPfad & "straftemp.pdf"
             If bolLibreOffice Then
-                Dim objFilter As Object = oServiceManager.Bridge_GetStruct("com.sun.star.beans.PropertyValue")
-                objFilter.Name = "FilterName"
-                objFilter.Value = "writer_pdf_Export"
-                doc.storeToURL(Replace("file:///" & strPdf, "\", "/"), New Object() {objFilter})
+                doc.storeToURL(Replace("file:///" & strPdf, "\", "/"), New Object() {MakePropertyValue("FilterName", "writer_pdf_Export")})
             Else
                 ' 17 = wdExportFormatPDF
                 doc.ExportAsFixedFormat(OutputFileName:=strPdf, ExportFormat:=17)

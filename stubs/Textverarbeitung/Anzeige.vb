@@ -11,7 +11,6 @@ Public Class frmAnzeige
     Public Sub New(strTitel As String)
         Text = strTitel
         Size = New Size(720, 800)
-        ShowInTaskbar = True
         Controls.Add(txtInhalt)
     End Sub
 

@@ -57,7 +57,7 @@ Public Class clsDokument
     Public ReadOnly Kaestchen As New List(Of clsKaestchen)
     Private ReadOnly lstStellen As New List(Of WeakReference)
 
-    Public Function Stelle(intPos As Integer, bolEnde As Boolean) As clsStelle
+    Private Function Stelle(intPos As Integer, bolEnde As Boolean) As clsStelle
         Dim s As New clsStelle(Math.Max(0, Math.Min(intPos, Text.Length)), bolEnde)
         lstStellen.Add(New WeakReference(s))
         Return s
@@ -65,6 +65,12 @@ Public Class clsDokument
 
     Public Function Bereich(intA As Integer, intB As Integer) As clsBereich
         Return New clsBereich With {.A = Stelle(intA, False), .B = Stelle(intB, True)}
+    End Function
+
+    ''' <summary>Derselbe Bereich mit eigenen Stellen, damit Ändern des einen den anderen nicht verschiebt</summary>
+    Public Function Kopie(b As clsBereich) As clsBereich
+        If b.Tabelle IsNot Nothing Then Return New clsBereich With {.Tabelle = b.Tabelle, .Zeile = b.Zeile, .Spalte = b.Spalte}
+        Return Bereich(b.A.Pos, b.B.Pos)
     End Function
 
     ''' <summary>Den Text von intA bis intB durch strNeu ersetzen; alle Stellen rücken mit</summary>
@@ -172,7 +178,7 @@ Public Class clsDokument
 
         Public Sub Lesen(x As XElement)
             For Each n In x.Nodes
-                If TypeOf n Is XText AndAlso x.Name.Namespace = TXT OrElse TypeOf n Is XText AndAlso x.Name.Namespace = LOEXT Then
+                If TypeOf n Is XText AndAlso (x.Name.Namespace = TXT OrElse x.Name.Namespace = LOEXT) Then
                     sb.Append(DirectCast(n, XText).Value)
                 ElseIf TypeOf n Is XElement Then
                     Element(DirectCast(n, XElement))

@@ -165,7 +165,7 @@ Public Class LOText
         Return New LOBereich(dok, dok.Modell.Bereich(0, 0))
     End Function
     Public Function createTextCursorByRange(aTextPosition As LOBereich) As LOBereich
-        Return New LOBereich(dok, aTextPosition.Kopie)
+        Return New LOBereich(dok, dok.Modell.Kopie(aTextPosition.Bereich))
     End Function
     Public Function getEnd() As LOBereich
         Return New LOBereich(dok, dok.Modell.Bereich(dok.Modell.Text.Length, dok.Modell.Text.Length))
@@ -218,10 +218,6 @@ Public Class LOBereich
             Return dok.Modell
         End Get
     End Property
-    Friend Function Kopie() As clsBereich
-        If Bereich.Tabelle IsNot Nothing Then Return New clsBereich With {.Tabelle = Bereich.Tabelle, .Zeile = Bereich.Zeile, .Spalte = Bereich.Spalte}
-        Return M.Bereich(Bereich.A.Pos, Bereich.B.Pos)
-    End Function
     Friend Sub Einfuegen(s As String, bolErsetzen As Boolean)
         If Bereich.Tabelle IsNot Nothing Then
             setString(If(bolErsetzen, "", getString()) & s)
@@ -331,7 +327,7 @@ Public Class LOTextmarke
         t = tm
     End Sub
     Public Function getAnchor() As LOBereich
-        Return New LOBereich(dok, New LOBereich(dok, t.Bereich).Kopie)
+        Return New LOBereich(dok, dok.Modell.Kopie(t.Bereich))
     End Function
 End Class
 

@@ -177,7 +177,7 @@ Public Class WordTextmarken
     Public Function Add(Name As String, Optional Range As Object = Nothing) As WordTextmarke
         Dim b As WordBereich = If(Range, app.Selection)
         dok.Modell.Textmarken.RemoveAll(Function(x) String.Equals(x.Name, Name, StringComparison.OrdinalIgnoreCase))
-        Dim t As New clsTextmarke With {.Name = Name, .Bereich = b.Kopie}
+        Dim t As New clsTextmarke With {.Name = Name, .Bereich = dok.Modell.Kopie(b.Bereich)}
         dok.Modell.Textmarken.Add(t)
         Return New WordTextmarke(app, dok, t)
     End Function
@@ -192,7 +192,7 @@ Public Class WordTextmarke
     End Sub
     Public ReadOnly Property Range As WordBereich
         Get
-            Return New WordBereich(app, dok, t.Bereich).Kopie_als_Bereich
+            Return New WordBereich(app, dok, dok.Modell.Kopie(t.Bereich))
         End Get
     End Property
     Public Sub [Select]()
@@ -222,15 +222,6 @@ Public Class WordBereich
             Return Dok.Modell
         End Get
     End Property
-
-    ''' <summary>Dieselbe Stelle mit eigenen Stellen, damit Ändern des einen den anderen nicht verschiebt</summary>
-    Friend Function Kopie() As clsBereich
-        If Bereich.Tabelle IsNot Nothing Then Return New clsBereich With {.Tabelle = Bereich.Tabelle, .Zeile = Bereich.Zeile, .Spalte = Bereich.Spalte}
-        Return M.Bereich(Bereich.A.Pos, Bereich.B.Pos)
-    End Function
-    Friend Function Kopie_als_Bereich() As WordBereich
-        Return New WordBereich(app, Dok, Kopie)
-    End Function
 
     Public ReadOnly Property Start As Integer
         Get
@@ -303,7 +294,7 @@ Public Class WordAuswahl
     End Sub
     Friend Sub Setzen(b As WordBereich)
         Dok = b.Dok
-        Bereich = b.Kopie
+        Bereich = b.Dok.Modell.Kopie(b.Bereich)
     End Sub
     ''' <summary>Ersetzt die Auswahl; danach steht sie hinter dem Text</summary>
     Public Sub TypeText(Text As String)
