@@ -79,8 +79,15 @@ Public Class AblaufTests
                                     frm.txtBegruendungAuslagen.Focus()
                                     frm.txtBegruendungAuslagen.SelectAll()
                                     Application.DoEvents()
+                                    ' Leere Zwischenablage: Einfügen tut nichts
+                                    Clipboard.Clear()
+                                    frm.ToolStripMenuItemEinfügen.PerformClick()
+                                    Assert.Equal("Fahrt zur JVA", frm.txtBegruendungAuslagen.Text)
                                     frm.ToolStripMenuItemKopieren.PerformClick()
                                     Assert.Equal("Fahrt zur JVA", Clipboard.GetText())
+                                    frm.txtBegruendungAuslagen.Select(frm.txtBegruendungAuslagen.TextLength, 0)
+                                    frm.ToolStripMenuItemEinfügen.PerformClick()
+                                    Assert.Equal("Fahrt zur JVAFahrt zur JVA", frm.txtBegruendungAuslagen.Text)
                                 End Sub)
     End Sub
 

@@ -39,6 +39,8 @@ Friend Class frmRegistrierung
             ' Saves the licence before the demo form closes and the full program opens.
             Call Datei_schreiben()
             VB.MsgBox("Herzlichen Glückwunsch!" & vbNewLine & "Sie haben sich erfolgreich registriert!", MsgBoxStyle.Exclamation, "QuanoBex RVG premium: Registrierung erfolgreich")
+            ' OK, like frmDemo's own ways to the main form; a plain Close would end the program.
+            frmDemo.DialogResult = DialogResult.OK
             frmDemo.Close()
             frmStrafkosten.Show()
             Me.Close()

@@ -457,6 +457,8 @@ Partial Public Class frmStrafkosten
     End Sub
 
     Private Sub Einsteiger_beim_Start(sender As Object, e As EventArgs) Handles Me.Shown
+        ' Mono raises Shown also for a form that Load has already closed (licence check, missing system files).
+        If Not IsHandleCreated Then Return
         If strFenstertitel = "" Then Aktuelle_Datei_merken("")
         ' Deferred until the window has been shown, so positions are measured on the final layout.
         Me.BeginInvoke(New MethodInvoker(Sub()

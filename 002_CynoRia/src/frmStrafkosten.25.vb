@@ -372,7 +372,8 @@ Partial Public Class frmStrafkosten
         ' überprüfen, ob ein Klemmbrettelement in einem anzeigbaren Text-Format enthalten ist
         ' Die Prozedur wird dann beendet, wenn die Zwischenablage kein Text aufnehmen kann
         ' Der User bekommt keinen Hinwies warum keien Einfügung erfolgt
-        If Not clpObj.GetDataPresent(DataFormats.Text) Then Exit Sub
+        ' Mono returns Nothing for an empty clipboard, Windows an empty data object.
+        If clpObj Is Nothing OrElse Not clpObj.GetDataPresent(DataFormats.Text) Then Exit Sub
         ' Assigning SelectedText replaces the selection, or inserts at the caret when nothing is
         ' selected. The focused control must be a TextBox, because CType raises an exception
         ' otherwise.
