@@ -67,6 +67,33 @@ Public Class AnrechnungTests
     End Sub
 
     <Fact>
+    Public Sub Hinweis_rechnet_Geschaeftsgebuehr_jetzt_an()
+        Testumgebung.Ausfuehren(Sub()
+                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
+                                    ' Angelegenheit I: Geschäftsgebühr 1,0 aus 6.000 € = 414,00 €
+                                    GebuehrenTests.Knoten_klicken(frm, "Außergerichtliche Tätigkeit - Teil 2")
+                                    Testumgebung.Bedienen(Of frmWert)(Sub(f)
+                                                                          f.txtGebuhrenSatz.Text = "1,0"
+                                                                          f.txtWert.Text = "6000"
+                                                                          f.btnOK.PerformClick()
+                                                                      End Sub)
+                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 2300 Geschäftsgebühr")
+                                    frm.tabAngelegenheiten.SelectedTab = frm.tpAngelegenheitNeu
+                                    Application.DoEvents()
+                                    GebuehrenTests.Knoten_klicken(frm, "Erster Rechtszug - Teil 3")
+                                    GebuehrenTests.Wertgebuehr_eintragen(frm, "VV 3100 Verfahrensgebühr", "6000")
+                                    Dim z = frm.pnlHinweise.Zeilen.Single(Function(x) x.Volltext.Contains("aus Angelegenheit I anrechnen"))
+                                    ' der Anwender klickt den Link "Jetzt anrechnen" und bestätigt den Vorschlag
+                                    Testumgebung.Bedienen(Of frmAnrechnung)(Sub(f) Testumgebung.Feld(Of Button)(f, "btnOK").PerformClick())
+                                    frm.pnlHinweise.Refresh()
+                                    Dim rc As Rectangle = z.Links.Single(Function(l) l.Value = "jetzt").Key
+                                    Testumgebung.Aufrufen(frm.pnlHinweise, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, rc.X + 2, rc.Y + rc.Height \ 2, 0))
+                                    Assert.StartsWith("abzgl. Geschäftsgebühr Nr. 2300 VV (1,0 aus 6.000,00 €, aus Angelegenheit I) zur Hälfte", frm(1))
+                                    Assert.Equal("-207,00 €", frm.PosBetrag(1))
+                                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Rahmengebuehr_anrechnen_hoechstens_bis_zur_Gebuehr()
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()

@@ -147,9 +147,9 @@ Partial Public Class frmStrafkosten
                                         If vorgeschlageneGebuehren Is Nothing Then vorgeschlageneGebuehren = Quellen_fuer_Anrechnung()
                                         For Each r In regeln
                                             ' Rules are tried in order of fewest targets. The
-                                            ' first rule with an unused source of matching Ziffer
-                                            ' wins.
-                                            xx.Quelle = vorgeschlageneGebuehren.Find(Function(g As clsRechnungsquelle) Not setVorgemerkt.Contains(g.AngelegenheitId & "|" & g.Schluessel) AndAlso g.Ziffer = r.Quelle)
+                                            ' first rule with an unused source whose VV number is
+                                            ' the rule's source wins.
+                                            xx.Quelle = vorgeschlageneGebuehren.Find(Function(g As clsRechnungsquelle) Not setVorgemerkt.Contains(g.AngelegenheitId & "|" & g.Schluessel) AndAlso g.Nummer = r.Quelle)
                                             If xx.Quelle IsNot Nothing Then
                                                 xx.Regel = r
                                                 Exit For
