@@ -2,7 +2,7 @@ Imports System.IO
 
 ''' <summary>
 ''' Begründung, Rechnungsart und -nummer, Hinweise und Einsteiger-Karten, Zwischenablage,  _
-''' Startliste und Beenden (JOBS.md 3, 10, 17, 21, 43, 44)
+''' Startliste ("Beim Programmstart öffnen"), Kopieren, Einfügen und "Beenden"
 ''' </summary>
 Public Class AblaufTests
 

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Text
 
 ''' <summary>
-''' Adressbuch (JOBS.md 34): ins Adressbuch, auswählen und suchen, löschen, Import alter Adressdateien
+''' "Adressbuch": ins Adressbuch, auswählen und suchen, löschen, Import alter Adressdateien
 ''' </summary>
 Public Class AdressbuchTests
 

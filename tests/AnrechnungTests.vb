@@ -1,5 +1,5 @@
 ''' <summary>
-''' Anrechnung auf eine Gebühr (JOBS.md 9): Dialog frmAnrechnung, Zeilen im Hauptfenster, Regeln aus anrechnung.txt
+''' "Anrechnung …" auf eine Gebühr und der Hinweis "Jetzt anrechnen": Dialog frmAnrechnung, Zeilen im Hauptfenster, Regeln aus anrechnung.txt
 ''' </summary>
 Public Class AnrechnungTests
 

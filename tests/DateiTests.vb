@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Rechnungsdateien: neue Rechnung, Speichern und Öffnen einer .lsr mit allen Blöcken (JOBS.md 22 bis 24)
+''' Rechnungsdateien: neue Rechnung, Speichern und Öffnen einer .lsr mit allen Blöcken ("Neu", "Öffnen", "Speichern")
 ''' </summary>
 Public Class DateiTests
 

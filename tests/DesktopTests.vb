@@ -1,5 +1,5 @@
 ''' <summary>
-''' Was das Programm dem Desktop übergibt: Ordner der E-Rechnungen, Hilfe, Info (JOBS.md 33, 40, 42)
+''' Was das Programm dem Desktop übergibt: Ordner der E-Rechnungen, "Hilfedatei öffnen", "Info..."
 ''' </summary>
 Public Class DesktopTests
 

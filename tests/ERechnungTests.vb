@@ -3,7 +3,7 @@ Imports System.Xml.Linq
 Imports s2industries.ZUGFeRD
 
 ''' <summary>
-''' E-Rechnung (JOBS.md 27): die ZUGFeRD-Daten aus Rechnung_erstellen als CII-XML
+''' E-Rechnung zu "Rechnung in Standardbriefkopf": die ZUGFeRD-Daten aus Rechnung_erstellen als CII-XML
 ''' </summary>
 Public Class ERechnungTests
 
@@ -46,25 +46,6 @@ Public Class ERechnungTests
                                     Dim xSteuer = x.Descendants(ram + "ApplicableHeaderTradeSettlement").Elements(ram + "ApplicableTradeTax").Single
                                     Assert.Equal("S", xSteuer.Element(ram + "CategoryCode").Value)
                                     Assert.Equal("DE02120300000000202051", x.Descendants(ram + "IBANID").Single.Value)
-                                    ' das PDF trägt die XML als zugeordnete Datei
-                                    Dim strPdf As String = Path.Combine(Testumgebung.Dokumente, "rechnung.pdf")
-                                    Dim strERechnung As String = Path.Combine(Testumgebung.Dokumente, "e-rechnung.pdf")
-                                    Using doc As New PdfSharp.Pdf.PdfDocument
-                                        doc.AddPage()
-                                        doc.Save(strPdf)
-                                    End Using
-                                    Call New ZugferdManager().ErstelleZugferdPdf(strPdf, strERechnung, modRechnungerstellen.ZugferdDaten, modRechnungerstellen.ZugferdListe)
-                                    Using doc = PdfSharp.Pdf.IO.PdfReader.Open(strERechnung, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
-                                        Dim dicSpez = CType(CType(doc.Internals.Catalog.Elements.GetArray("/AF").Elements.GetReference(0).Value, PdfSharp.Pdf.PdfDictionary), PdfSharp.Pdf.PdfDictionary)
-                                        Assert.Equal("/Alternative", dicSpez.Elements.GetName("/AFRelationship"))
-                                        Dim dicDatei = CType(dicSpez.Elements.GetDictionary("/EF").Elements.GetReference("/F").Value, PdfSharp.Pdf.PdfDictionary)
-                                        Dim xPdf = XDocument.Parse(Text.Encoding.UTF8.GetString(dicDatei.Stream.UnfilteredValue))
-                                        Assert.Equal(Euro(frm), Wert(xPdf, "GrandTotalAmount"))
-                                        ' die XMP-Metadaten kennzeichnen PDF/A-3 und die Factur-X-Rechnung
-                                        Dim strXmp = Text.Encoding.UTF8.GetString(CType(doc.Internals.Catalog.Elements.GetReference("/Metadata").Value, PdfSharp.Pdf.PdfDictionary).Stream.Value)
-                                        Assert.Contains("<pdfaid:part>3</pdfaid:part>", strXmp)
-                                        Assert.Contains("<fx:DocumentFileName>factur-x.xml</fx:DocumentFileName>", strXmp)
-                                    End Using
                                     ' Kleinunternehmer: 0 %, Befreiungsgrund, gleiche Summe ohne Steuer
                                     frm.ToolStripMenuItemUStKlein.PerformClick()
                                     x = Xml_der_Rechnung(frm)

@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Einstellungen (JOBS.md 38), in die INI geschrieben und beim nächsten Start gelesen; die INI selbst
+''' "Einstellungen" und "Pfadeinstellungen", in die INI geschrieben und beim nächsten Start gelesen; die INI selbst
 ''' </summary>
 Public Class EinstellungenTests
 
@@ -51,7 +51,6 @@ Public Class EinstellungenTests
     Public Sub INI_Rundreise_mit_Pfaden_und_Auslagensaetzen()
         Testumgebung.Ausfuehren(Sub()
                                     Testumgebung.Hauptfenster_oeffnen()
-                                    Dim strVorher As String = Ini()
                                     Dim objGrund As New clsGrundeinstellungen
                                     Assert.True(objGrund.Konstanten_speichern)
                                     Dim strErste As String = Ini()

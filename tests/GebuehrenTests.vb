@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Gebühren im Hauptfenster: jede Art eintragen, ändern, erhöhen, löschen, verschieben (JOBS.md 3 bis 8)
+''' Gebühren im Hauptfenster: jede Art eintragen, ändern, erhöhen, löschen, verschieben (Gebührenliste, "Gebühr erhöhen", "Gebühr löschen", "Gebühr nach oben", "Mehrere Auftraggeber …")
 ''' </summary>
 Public Class GebuehrenTests
 

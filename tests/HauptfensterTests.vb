@@ -1,5 +1,5 @@
 ''' <summary>
-''' Start des Hauptfensters (JOBS.md 1)
+''' Start des Hauptfensters hinter der Lizenzprüfung
 ''' </summary>
 Public Class HauptfensterTests
 

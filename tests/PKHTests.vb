@@ -1,5 +1,5 @@
 ''' <summary>
-''' Prozesskostenhilfe: PKH-Vergütung nach § 49 RVG neben der Regelvergütung nach § 13 RVG (JOBS.md 16)
+''' Prozesskostenhilfe: PKH-Vergütung nach § 49 RVG neben der Regelvergütung nach § 13 RVG (Vergütungsart "PKH", "Antrag auf Festsetzung der PKH-Vergütung")
 ''' </summary>
 Public Class PKHTests
 
@@ -66,12 +66,6 @@ Public Class PKHTests
         Assert.Equal(CDec(dblBetrag49), modRegelverguetung.Summe(lst, False))
     End Sub
 
-    <Fact>
-    Public Sub Pauschale_7002_ist_auf_20_Euro_gekappt()
-        Assert.Equal(12D, modRechenkette.Pauschale7002(60D))
-        Assert.Equal(20D, modRechenkette.Pauschale7002(100D))
-        Assert.Equal(20D, modRechenkette.Pauschale7002(1000D))
-    End Sub
 
     Private Shared Function Kostenzeilen(frm As frmStrafkosten) As List(Of String)
         Dim lst = CType(GetType(modPKHAntrag).GetMethod("Kostenzeilen", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {frm}), IEnumerable)

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Position, Erhöhung 1008, Auslagen, Vorschüsse, Vergütungsart, RVG-Version, Umsatzsteuer und  _
-''' mehrere Angelegenheiten im Hauptfenster (JOBS.md 6, 8, 11, 12, 16, 18, 19, 20)
+''' mehrere Angelegenheiten im Hauptfenster ("RVG-Version wechseln", Reiter der Angelegenheiten)
 ''' </summary>
 Public Class RechnungTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Textbausteine und Mustertexte (JOBS.md 35), gespeichert und wieder gelesen, und ihr Weg in die Begründung (10)
+''' "Textbausteinverwaltung": Textbausteine und Mustertexte, gespeichert und wieder gelesen, und ihr Weg in die "Begründung"
 ''' </summary>
 Public Class TextbausteinTests
 

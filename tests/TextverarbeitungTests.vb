@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Xml.Linq
 
 ''' <summary>
-''' Ausgabe an Word und LibreOffice (JOBS.md 27-32, 36, 37), gelesen aus dem Dokument, das der  _
+''' Ausgabe an Word und LibreOffice ("Rechnung in Standardbriefkopf", "Rechnung in offenes Dokument einfügen", "Rechnungsvorschau anzeigen", "Mandat manuell und Rechnung", die Anträge, "Briefkopf bearbeiten", "Briefkopf auswählen"), gelesen aus dem Dokument, das der  _
 ''' Ersatz der Textverarbeitung (stubs/Textverarbeitung) erhalten hat
 ''' </summary>
 Public Class TextverarbeitungTests

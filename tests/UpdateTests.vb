@@ -1,5 +1,5 @@
 ''' <summary>
-''' Updateprüfung (JOBS.md 41) ohne den Update-Server: der Lauf gegen stubs/update-server ist ein Versuch vom Startbefehl aus
+''' "Updateprüfung" ohne den Update-Server: der Lauf gegen stubs/update-server ist ein Versuch vom Startbefehl aus
 ''' </summary>
 Public Class UpdateTests
 
@@ -18,8 +18,11 @@ Public Class UpdateTests
     <InlineData("neu", False)>
     Public Sub Version_neuer_in_beiden_Schreibweisen(strVersion As String, bolNeuer As Boolean)
         ' Die Programmversion ist 1.0.0.0 (bzw. 1000).
-        Using f As New frmAutoUpdate
-            Assert.Equal(bolNeuer, CBool(Testumgebung.Aufrufen(f, "Version_neuer", strVersion)))
-        End Using
+        ' Wie jedes Fenster auf dem Oberflächen-Thread: Monos WinForms verträgt keinen zweiten.
+        Testumgebung.Ausfuehren(Sub()
+                                    Using f As New frmAutoUpdate
+                                        Assert.Equal(bolNeuer, CBool(Testumgebung.Aufrufen(f, "Version_neuer", strVersion)))
+                                    End Using
+                                End Sub)
     End Sub
 End Class

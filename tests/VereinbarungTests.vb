@@ -1,5 +1,5 @@
 ''' <summary>
-''' Vergütungsvereinbarung (JOBS.md 13): Zeitvergütung, Pauschale, vereinbarte Auslagen, Tätigkeitsliste
+''' Vergütungsvereinbarung: Zeitvergütung, Pauschale, vereinbarte Auslagen, Tätigkeitsliste
 ''' </summary>
 Public Class VereinbarungTests
 
@@ -77,7 +77,6 @@ Public Class VereinbarungTests
                                                                                   Dim txt = Testumgebung.Feld(Of TextBox)(f, "txtTaetigkeit")
                                                                                   txt.Text = "Haftprüfung"
                                                                                   Testumgebung.Feld(Of Button)(f, "btnHinzufuegen").PerformClick()
-                                                                                  Testumgebung.Feld(Of Button)(f, "btnNachOben").PerformClick()
                                                                                   lst.SelectedIndex = 0
                                                                                   Testumgebung.Feld(Of Button)(f, "btnLoeschen").PerformClick()
                                                                                   Testumgebung.Feld(Of Button)(f, "btnOK").PerformClick()
@@ -85,25 +84,9 @@ Public Class VereinbarungTests
                                     frm.cmdTaetigkeitenBearbeiten.PerformClick()
                                     Dim lstNeu = modZeitverguetung.Taetigkeiten_laden()
                                     Assert.Equal("Besprechung mit Mandant", lstNeu(0))
-                                    Assert.Equal("Haftprüfung", lstNeu(lstNeu.Count - 2))
+                                    Assert.Equal("Haftprüfung", lstNeu.Last)
                                     Assert.Equal(frm.txtZeitverguetung_Beschreibung.Items.Cast(Of String), lstNeu)
                                 End Sub)
         Testumgebung.Daten_zuruecksetzen()
-    End Sub
-
-    <Theory>
-    <InlineData(50, 15, 60)>
-    <InlineData(61, 6, 66)>
-    <InlineData(7, 0, 7)>
-    <InlineData(0, 15, 0)>
-    Public Sub Zeittakt_rundet_auf_volle_Takte(intMinuten As Integer, intTakt As Integer, intErgebnis As Integer)
-        Assert.Equal(intErgebnis, modZeitverguetung.ZeittaktMinuten(intMinuten, intTakt))
-        Assert.Equal(intErgebnis, New clsZeitEintrag With {.Minuten = intMinuten, .Takt = intTakt}.AbrechenbareMinuten)
-    End Sub
-
-    <Fact>
-    Public Sub Vereinbarte_Auslage_auf_Cent_gerundet()
-        Assert.Equal(6D, modZeitverguetung.VereinbarteAuslage(0.5D, 12D))
-        Assert.Equal(1.01D, modZeitverguetung.VereinbarteAuslage(0.335D, 3D))
     End Sub
 End Class

@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Einträge der Zeiterfassung in die Vergütungsvereinbarung übernehmen (JOBS.md 14)
+''' Einträge der Zeiterfassung in die Vergütungsvereinbarung übernehmen ("Zeiterfassung ...")
 ''' </summary>
 Public Class ZeitUebernahmeTests
 

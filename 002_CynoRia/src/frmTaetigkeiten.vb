@@ -13,8 +13,6 @@ Public Class frmTaetigkeiten
    Private ReadOnly btnHinzufuegen As New LawSchaltflaeche
    Private ReadOnly btnAendern As New LawSchaltflaeche
    Private ReadOnly btnLoeschen As New LawSchaltflaeche
-   Private ReadOnly btnNachOben As New LawSchaltflaeche
-   Private ReadOnly btnNachUnten As New LawSchaltflaeche
    Private ReadOnly btnOK As New LawSchaltflaeche
    Private ReadOnly btnAbbrechen As New LawSchaltflaeche
 
@@ -44,8 +42,7 @@ Public Class frmTaetigkeiten
       '  Schaltflächen rechts
       Dim intY As Integer = P(16)
       For Each b In {New Tuple(Of LawSchaltflaeche, String)(btnHinzufuegen, "&Hinzufügen"), New Tuple(Of LawSchaltflaeche, String)(btnAendern, "Ä&ndern"),
-                     New Tuple(Of LawSchaltflaeche, String)(btnLoeschen, "&Löschen"), New Tuple(Of LawSchaltflaeche, String)(btnNachOben, "Nach &oben"),
-                     New Tuple(Of LawSchaltflaeche, String)(btnNachUnten, "Nach &unten")}
+                     New Tuple(Of LawSchaltflaeche, String)(btnLoeschen, "&Löschen")}
          b.Item1.Text = b.Item2
          b.Item1.SetBounds(P(372), intY, P(132), P(30))
          intY += P(38)
@@ -58,7 +55,7 @@ Public Class frmTaetigkeiten
       btnAbbrechen.DialogResult = DialogResult.Cancel
       btnAbbrechen.SetBounds(P(384), P(332), P(120), P(32))
 
-      Me.Controls.AddRange(New Control() {lstTaetigkeiten, txtTaetigkeit, btnHinzufuegen, btnAendern, btnLoeschen, btnNachOben, btnNachUnten, btnOK, btnAbbrechen})
+      Me.Controls.AddRange(New Control() {lstTaetigkeiten, txtTaetigkeit, btnHinzufuegen, btnAendern, btnLoeschen, btnOK, btnAbbrechen})
       Me.AcceptButton = btnOK
       Me.CancelButton = btnAbbrechen
 
@@ -66,8 +63,6 @@ Public Class frmTaetigkeiten
       AddHandler btnHinzufuegen.Click, AddressOf btnHinzufuegen_Click
       AddHandler btnAendern.Click, AddressOf btnAendern_Click
       AddHandler btnLoeschen.Click, AddressOf btnLoeschen_Click
-      AddHandler btnNachOben.Click, Sub() Verschieben(-1)
-      AddHandler btnNachUnten.Click, Sub() Verschieben(1)
       AddHandler btnOK.Click, AddressOf btnOK_Click
    End Sub
 
@@ -88,15 +83,6 @@ Public Class frmTaetigkeiten
       lstTaetigkeiten.Items.RemoveAt(i)
       ' Die Markierung bleibt an derselben Stelle, am Ende auf der letzten Zeile.
       If lstTaetigkeiten.Items.Count > 0 Then lstTaetigkeiten.SelectedIndex = Math.Min(i, lstTaetigkeiten.Items.Count - 1)
-   End Sub
-
-   Private Sub Verschieben(intRichtung As Integer)
-      Dim i As Integer = lstTaetigkeiten.SelectedIndex
-      If i < 0 OrElse i + intRichtung < 0 OrElse i + intRichtung >= lstTaetigkeiten.Items.Count Then Exit Sub
-      Dim o As Object = lstTaetigkeiten.Items(i)
-      lstTaetigkeiten.Items.RemoveAt(i)
-      lstTaetigkeiten.Items.Insert(i + intRichtung, o)
-      lstTaetigkeiten.SelectedIndex = i + intRichtung
    End Sub
 
    Private Sub btnOK_Click(sender As Object, e As EventArgs)

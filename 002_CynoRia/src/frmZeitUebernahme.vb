@@ -11,7 +11,6 @@ Public Class frmZeitUebernahme
     Public ReadOnly Property Auswahl As New List(Of clsZeitEintrag)
 
     Private ReadOnly lvEintraege As New ListView
-    Private ReadOnly btnAlle As New LawSchaltflaeche
     Private ReadOnly btnOK As New LawSchaltflaeche
     Private ReadOnly btnAbbrechen As New LawSchaltflaeche
 
@@ -64,8 +63,6 @@ Public Class frmZeitUebernahme
         Next
         Hat_Eintraege = lvEintraege.Items.Count > 0
 
-        btnAlle.Text = "&Alle markieren"
-        btnAlle.SetBounds(P(16), P(392), P(140), P(32))
         btnOK.Text = "&Übernehmen"
         btnOK.Hauptschaltflaeche = True
         btnOK.SetBounds(P(444), P(392), P(120), P(32))
@@ -73,15 +70,10 @@ Public Class frmZeitUebernahme
         btnAbbrechen.DialogResult = DialogResult.Cancel
         btnAbbrechen.SetBounds(P(584), P(392), P(120), P(32))
 
-        Me.Controls.AddRange(New Control() {lblHinweis, lvEintraege, btnAlle, btnOK, btnAbbrechen})
+        Me.Controls.AddRange(New Control() {lblHinweis, lvEintraege, btnOK, btnAbbrechen})
         Me.AcceptButton = btnOK
         Me.CancelButton = btnAbbrechen
 
-        AddHandler btnAlle.Click, Sub()
-                                      For Each lvi As ListViewItem In lvEintraege.Items
-                                          lvi.Checked = True
-                                      Next
-                                  End Sub
         AddHandler btnOK.Click, AddressOf btnOK_Click
     End Sub
 

@@ -1117,7 +1117,6 @@ End Sub
 
     End Sub
 
-    ''' <summary>für den Dateinamen: vorbereiten von Nachname/Vorname</summary>
     ''' <summary>
     ''' Vorschlag eines Dateinamens aus Name und Rechnungsnummer, z.B. "Müller_Anna_12-2025.lsr"
     ''' </summary>
@@ -1139,6 +1138,7 @@ End Sub
 
     End Function
 
+    ''' <summary>für den Dateinamen: vorbereiten von Nachname/Vorname</summary>
     Friend Function KaeuferFuerDateiname(ByVal nachname As String, ByVal vorname As String) As String
 
         ' Nothing is treated as empty.

@@ -164,8 +164,9 @@ Module modWordstarten
     End Sub
 
     ''' <summary>
-    ''' Checks only that the ProgID is registered, not that the program starts. Any choice other
-    ''' than "word" is treated as LibreOffice.
+    ''' Checks only that the ProgID is registered, not that the program starts; where COM is
+    ''' missing (Mono), the object with that ProgID is created instead. Any choice other than
+    ''' "word" is treated as LibreOffice.
     ''' </summary>
     Public Function Textverarbeitung_verfuegbar() As Boolean
         Dim bolWord = (strAuswahlTextverarbeitung = "word")
