@@ -87,16 +87,21 @@ Public Class GebuehrenTests
     End Sub
 
     <Fact>
-    Public Sub Freier_Betrag_Bezugsgebuehr_und_Bruttogebuehr()
+    Public Sub Freier_Betrag_Entbehrlichkeitsgebuehr_und_Bruttogebuehr()
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
                                     Knoten_klicken(frm, "Gerichtliches Verfahren")
-                                    Gebuehr_klicken(frm, "VV 4141 Zusätzliche Gebühr (Hauptverhandlung entbehrlich)")
+                                    Gebuehr_klicken(frm, "VV 4141, Verfahrensgebühr erster Rechtszug Amtsgericht")
                                     Assert.Equal(0, frm.dgvGebuehren.Rows.Count)
                                     Assert.Contains("zunächst die Gebühr des zugehörigen Verfahrens", Testumgebung.Meldungen.Last)
                                     Gebuehr_klicken(frm, "VV 4106 Verfahrensgebühr erster Rechtszug Amtsgericht")
-                                    Gebuehr_klicken(frm, "VV 4141 Zusätzliche Gebühr (Hauptverhandlung entbehrlich)")
-                                    Assert.Equal(frm.PosBetrag(0), frm.PosBetrag(1))
+                                    Markieren(frm, 0)
+                                    frm.ts_Rechnung_Erhoehen.PerformClick()
+                                    Testumgebung.Meldungen.Clear()
+                                    ' die Mittelgebühr des ersparten Verfahrens (48 € bis 348 €), nicht der erhöhte Betrag der Nr. 4106
+                                    Gebuehr_klicken(frm, "VV 4141, Verfahrensgebühr erster Rechtszug Amtsgericht")
+                                    Assert.Equal("198,00 €", frm.PosBetrag(1))
+                                    Assert.DoesNotContain(Testumgebung.Meldungen, Function(m) m.Contains("Fehler"))
 
                                     Dim frm2 = Testumgebung.Hauptfenster_oeffnen()
                                     Knoten_klicken(frm2, "Außergerichtliche Tätigkeit - Teil 2")
@@ -141,6 +146,8 @@ Public Class GebuehrenTests
                                     Wertgebuehr_eintragen(frm, "VV 3100 Verfahrensgebühr", "5000")
                                     ' Der Wert der ersten Betriebsgebühr wird gemeinsamer Wert; die Terminsgebühr übernimmt ihn ohne Dialog.
                                     Assert.Equal("5.000,00", frm.tstxtGemeinsamerWert.Text)
+                                    ' Das Feld ist zu sehen und anzuklicken.
+                                    Assert.Equal(frm.Px(120), frm.tstxtGemeinsamerWert.Bounds.Width)
                                     Gebuehr_klicken(frm, "VV 3104 Terminsgebühr")
                                     Assert.Equal("425,40 €", frm.PosBetrag(1))
                                     frm.tstxtGemeinsamerWert.Text = "10000"

@@ -340,6 +340,13 @@ Partial Public Class frmStrafkosten
         ' The grid is sized to show all rows without its own scrollbar: header height plus row
         ' heights plus 2 pixels.
         dgvGebuehren.Height = dgvGebuehren.ColumnHeadersHeight + intTop + 2    'Zeilen plus Kopfabstand
+        ' Mono keeps the scroll offset from a time the grid was smaller, so the first rows stay
+        ' hidden; making row 0 current scrolls back to the top.
+        If dgvGebuehren.VerticalScrollingOffset <> 0 AndAlso dgvGebuehren.Rows.Count > 0 Then
+            Dim objZelle As DataGridViewCell = dgvGebuehren.CurrentCell
+            dgvGebuehren.CurrentCell = dgvGebuehren.Rows(0).Cells(1)
+            dgvGebuehren.CurrentCell = objZelle
+        End If
         intZeilenhoehe = dgvGebuehren.Top + dgvGebuehren.Height
         lblRegelverguetung.SetBounds(Px(20), intZeilenhoehe + Px(12), dgvGebuehren.Width, Px(40))
         PanelBerechnung.Invalidate(True)

@@ -159,6 +159,8 @@ Partial Public Class frmStrafkosten
         tslblGemeinsamerWert.Padding = New Padding(0, 0, Px(4), 0)
         tstxtGemeinsamerWert.Margin = New Padding(Px(24), 0, 0, 0)
         tstxtGemeinsamerWert.Size = New Size(Px(120), tstxtGemeinsamerWert.Height)
+        ' Mono lays the field out at the preferred width of its text box, i.e. of its text (0 when empty).
+        tstxtGemeinsamerWert.TextBox.MinimumSize = New Size(Px(120), 0)
         tslblGemeinsamerWertEuro.Margin = New Padding(Px(2), 0, Px(14), 0)
         ToolStrip_Platzhalter.Margin = New Padding(Px(24), 0, 0, 0)
         tslblUSt.Margin = New Padding(Px(18), 0, 0, 0)

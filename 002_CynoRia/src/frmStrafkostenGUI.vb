@@ -217,8 +217,8 @@ Partial Public Class frmStrafkosten
 
       ' Zeitvergütung:
       lblVereinbarung_schreiben = Sub(cntControl, lblAnfang, cntEnde)
-                                    cntControl.Left = lblAnfang.Right + 6
-                                    cntEnde.Left = cntControl.Right + 16
+                                    lblAnfang.Left = cntControl.Right + 16
+                                    cntEnde.Left = lblAnfang.Right + 6
                                   End Sub
 
       lblVereinbarung_schreiben.Invoke(dtpZeitverguetung_Datum, lblZeitverguetung_Beschreibung, txtZeitverguetung_Beschreibung)
