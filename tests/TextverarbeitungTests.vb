@@ -88,6 +88,9 @@ Public Class TextverarbeitungTests
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
                                     modVariablen.strAuswahlTextverarbeitung = strTextverarbeitung
+                                    ' Antragsteller aus den Einstellungen, Anschrift aus den Verkäuferdaten
+                                    modVariablen.ANT_Grad = "Dr." : modVariablen.ANT_Vorname = "Hanna" : modVariablen.ANT_Name = "Roth" : modVariablen.ANT_Nation = "deutsch"
+                                    Verkaeufer_und_Kaeufer_eingeben(frm)
                                     PKHTests.PKH_waehlen(frm)
                                     GebuehrenTests.Knoten_klicken(frm, "Erster Rechtszug - Teil 3")
                                     GebuehrenTests.Wertgebuehr_eintragen(frm, "VV 3100 Verfahrensgebühr", "5000")
@@ -100,6 +103,7 @@ Public Class TextverarbeitungTests
                                                                            End Sub)
                                     frm.ToolStripMenuItemPKHAntrag.PerformClick()
                                     Dim m = Letztes_Dokument()
+                                    Assert.Contains("Antragsteller: Dr. Hanna Roth" & vbCr & "Hauptstraße 1, deutsch 10115 Berlin", m.Text)
                                     Assert.Equal("Meier", Textmarke(m, "Partei1"))
                                     Assert.Equal("Schulze", Textmarke(m, "Partei2"))
                                     Assert.Equal({"Z58_nicht", "V47_Betrag", "BH_nicht", "NichtVertreten"}, Angekreuzt(m))
@@ -123,6 +127,11 @@ Public Class TextverarbeitungTests
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
                                     modVariablen.strAuswahlTextverarbeitung = strTextverarbeitung
                                     PKHTests.Pflichtverteidiger_mit_4100_und_4104(frm)
+                                    ' eine zweite Angelegenheit: das gerichtliche Verfahren
+                                    frm.tabAngelegenheiten.SelectedTab = frm.tpAngelegenheitNeu
+                                    Application.DoEvents()
+                                    GebuehrenTests.Knoten_klicken(frm, "Gerichtliches Verfahren")
+                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4106 Verfahrensgebühr erster Rechtszug Amtsgericht")
                                     frm.txtPartei1.Text = "Meier"
                                     frm.txtPartei2.Text = "Diebstahl"
                                     Testumgebung.Bedienen(Of frmPVAntrag)(Sub(f)
@@ -137,8 +146,11 @@ Public Class TextverarbeitungTests
                                     Assert.Contains("Z58V_Betrag", Angekreuzt(m))
                                     Assert.Contains("Vor_nicht", Angekreuzt(m))
                                     Assert.Equal("100,00", Textmarke(m, "Z58V_Betrag"))
-                                    Assert.Equal("Grundgebühr;4100;192,00", Zeile(m, 2))
-                                    Assert.Equal("370,40", Textmarke(m, "Summe_EUR"))
+                                    Assert.Equal("I. Vorbereitendes Verfahren;;", Zeile(m, 2))
+                                    Assert.Equal("Grundgebühr;4100;192,00", Zeile(m, 3))
+                                    Assert.Equal("II. Gerichtliches Verfahren;;", Zeile(m, 6))
+                                    Assert.Equal("Verfahrensgebühr erster Rechtszug Amtsgericht;4106;158,40", Zeile(m, 7))
+                                    Assert.Equal("548,80", Textmarke(m, "Summe_EUR"))
                                     ' der Hinweis nach § 58 Abs. 3 RVG steht unter der Kostentabelle
                                     Dim intHinweis = m.Text.IndexOf("Hinweis: Anrechnung von Vorschüssen und Zahlungen nach § 58 Abs. 3 RVG")
                                     Assert.True(intHinweis >= m.Tabellen.Single.Stelle.Pos AndAlso intHinweis < m.Text.IndexOf("Summe:"), "Hinweis unter der Tabelle")
@@ -228,7 +240,8 @@ Public Class TextverarbeitungTests
                                     Dim intAnzahl = LODesktop.Desktop.Dokumente.Count
                                     frm.ToolStripMenuItemInOffenesDokumentEinfuegen.PerformClick()
                                     Assert.Equal(intAnzahl, LODesktop.Desktop.Dokumente.Count)
-                                    ' an der Cursorstelle, dem Textanfang
+                                    ' an der Cursorstelle, dem Textanfang, als eigene Absätze vor dem Briefkopf
+                                    Assert.Contains("Mit freundlichen Grüßen" & vbCr & vbCr & "Kanzlei", m.Text)
                                     Assert.True(m.Text.IndexOf("Rechtsanwaltsvergütung") < m.Text.IndexOf("Kanzlei"))
                                     Assert.Contains("309,40 €", m.Text)
                                     Assert.Empty(Testumgebung.Meldungen)

@@ -155,7 +155,8 @@ Public Class clsDokument
             Dim e = If(z.GetEntry("word/document.xml"), z.GetEntry("content.xml"))
             If e Is Nothing Then Throw New IOException("Kein Textdokument: " & strPfad)
             Using s = e.Open
-                Dim x = XDocument.Load(s)
+                ' Leerzeichen zwischen zwei Textmarken eines Absatzes sind Text
+                Dim x = XDocument.Load(s, LoadOptions.PreserveWhitespace)
                 Dim l As New clsLeser With {.Dok = d}
                 l.Lesen(x.Root)
                 d.Text = l.sb.ToString

@@ -263,9 +263,11 @@ Public Class LOBereich
             Return If(Bereich.Tabelle Is Nothing, Nothing, New LOZelle(dok, Bereich.Tabelle, Bereich.Zeile, Bereich.Spalte))
         End Get
     End Property
-    ''' <summary>Den Text einer Datei (hier RTF) an der Stelle einfügen</summary>
+    ''' <summary>Den Text einer Datei (hier RTF) an der Stelle einfügen; ihr letzter Absatz endet mit ihr,
+    ''' der Cursor steht am Ende ihres Textes</summary>
     Public Sub insertDocumentFromURL(aURL As String, aOptions As Object)
-        Einfuegen(clsDokument.Rtf_Text(clsDokument.Pfad_aus_Url(aURL)), True)
+        Einfuegen(clsDokument.Rtf_Text(clsDokument.Pfad_aus_Url(aURL)) & vbCr, True)
+        If Bereich.Tabelle Is Nothing Then Setzen(Bereich.B.Pos - 1, Bereich.B.Pos - 1)
     End Sub
 
 #Region "Cursor"
@@ -291,6 +293,8 @@ Public Class LOBereich
         Setzen(Anfang(), If(bExpand, Bereich.B.Pos, Anfang()))
     End Sub
     Public Sub gotoEnd(bExpand As Boolean)
+        ' Der Cursor einer Zelle umfasst schon ihren ganzen Text
+        If Bereich.Tabelle IsNot Nothing Then Return
         Setzen(If(bExpand, Bereich.A.Pos, Ende()), Ende())
     End Sub
     Public Sub collapseToEnd()
@@ -347,10 +351,10 @@ Public Class LOTabelle
     Public Function getRows() As LOTabelle
         Return Me
     End Function
-    ''' <summary>nCount leere Zeilen an der Stelle nIndex (0-basiert) einfügen</summary>
+    ''' <summary>nCount leere Zeilen mit den Zellen der Zeile nIndex (0-basiert) an dieser Stelle einfügen</summary>
     Public Sub insertByIndex(nIndex As Integer, nCount As Integer)
         For i = 1 To nCount
-            t.Zeilen.Insert(nIndex, New List(Of String))
+            t.Zeilen.Insert(nIndex, Enumerable.Repeat("", t.Zeilen(nIndex).Count).ToList)
         Next
     End Sub
     ''' <summary>Zelle wie "B5": Spalte als Buchstabe, Zeile 1-basiert</summary>

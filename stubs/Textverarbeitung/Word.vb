@@ -313,7 +313,7 @@ Public Class WordAuswahl
     End Sub
     Public Sub InsertRowsBelow(NumRows As Integer)
         For i = 1 To NumRows
-            Bereich.Tabelle.Zeilen.Insert(Bereich.Zeile, New List(Of String))
+            Bereich.Tabelle.Zeilen.Insert(Bereich.Zeile, Enumerable.Repeat("", Bereich.Tabelle.Zeilen(Bereich.Zeile - 1).Count).ToList)
         Next
     End Sub
 End Class
