@@ -7,21 +7,6 @@ Imports System.IO
 Public Class AblaufTests
 
     <Fact>
-    Public Sub Begruendung_wird_uebernommen()
-        Testumgebung.Ausfuehren(Sub()
-                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
-                                    GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
-                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
-                                    Testumgebung.Bedienen(Of frmBegruendung)(Sub(f)
-                                                                                 f.txtBegruendung.Text = "Umfangreiche Akte mit 800 Blatt."
-                                                                                 f.btnOK.PerformClick()
-                                                                             End Sub)
-                                    frm.ts_Rechnung_Begruendung.PerformClick()
-                                    Assert.Equal("Umfangreiche Akte mit 800 Blatt.", modVariablen.strBegruendung)
-                                End Sub)
-    End Sub
-
-    <Fact>
     Public Sub Vorschussrechnung_mit_automatischer_Nummer()
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()

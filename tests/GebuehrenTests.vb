@@ -69,6 +69,8 @@ Public Class GebuehrenTests
                                     Knoten_klicken(frm, "Vorbereitendes Verfahren")
                                     Gebuehr_klicken(frm, "VV 4104 Verfahrensgebühr (Ermittl.-Verf.)")
                                     Assert.Equal("198,00 €", frm.PosBetrag(1))
+                                    ' die Tabelle zeigt alle Zeilen, die erste oben
+                                    Assert.Equal(0, frm.dgvGebuehren.VerticalScrollingOffset)
                                     Markieren(frm, 1)
                                     frm.ts_Rechnung_Erhoehen.PerformClick()
                                     Assert.Equal("208,00 €", frm.PosBetrag(1))

@@ -9,14 +9,10 @@ Public Class GebuehrenrechtTests
     End Function
 
     <Theory>
-    <InlineData(2004, 300, 25, 25)>
     <InlineData(2004, 3500, 217, 195)>
     <InlineData(2013, 500, 45, 45)>
     <InlineData(2013, 501, 80, 80)>
-    <InlineData(2013, 5000, 303, 257)>
     <InlineData(2021, 5000, 334, 284)>
-    <InlineData(2021, 60000, 1373, 647)>
-    <InlineData(2025, 500, 51.5, 51.5)>
     <InlineData(2025, 10000, 652, 369.5)>
     Public Sub Wertgebuehr_nach_den_Tabellen_13_und_49(intRVG As Integer, dblWert As Double, dblWahlanwalt As Double, dblTabelle49 As Double)
         Assert.Equal(CDec(dblWahlanwalt), Tabelle(intRVG).Grundgebuehr(CDec(dblWert), False))

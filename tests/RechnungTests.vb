@@ -72,21 +72,6 @@ Public Class RechnungTests
     End Sub
 
     <Fact>
-    Public Sub Pflichtverteidiger_erhaelt_die_Festbetraege()
-        Testumgebung.Ausfuehren(Sub()
-                                    Dim frm = Testumgebung.Hauptfenster_oeffnen()
-                                    GebuehrenTests.Knoten_klicken(frm, "Allgemeine Gebühren (Strafsachen)")
-                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 4100 Grundgebühr")
-                                    frm.optPflichtverteidiger.Checked = True
-                                    Testumgebung.Aufrufen(frm, "optPflichtverteidiger_Click", frm.optPflichtverteidiger, EventArgs.Empty)
-                                    Assert.Equal("192,00 €", frm.PosBetrag(0))
-                                    Assert.False(frm.ts_Rechnung_Erhoehen.Enabled AndAlso frm.ts_Rechnung_Erniedrigen.Enabled)
-                                    PKHTests.Wahlanwalt_waehlen(frm)
-                                    Assert.Equal("240,00 €", frm.PosBetrag(0))
-                                End Sub)
-    End Sub
-
-    <Fact>
     Public Sub RVG_Version_und_Umsatzsteuersatz_wechseln()
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()

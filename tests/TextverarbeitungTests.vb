@@ -305,5 +305,4 @@ Public Class TextverarbeitungTests
                                     Assert.False(File.Exists(Path.Combine(modVariablen.strERechnungsPfad, CStr(Today.Year), "Alpha GmbH_" & strNr.Replace("/", "_") & ".pdf")))
                                 End Sub)
     End Sub
-
 End Class
