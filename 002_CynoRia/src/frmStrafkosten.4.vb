@@ -32,6 +32,8 @@ Partial Public Class frmStrafkosten
 
     End Sub
     Private Sub frmStrafkosten_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' Mono raises Shown also for a form that Load has already closed (licence check, missing system files).
+        If Not IsHandleCreated Then Return
 
         Seitenleiste_einstellen(panelVerfahrensdaten.Visible, SplitContainerMain.SplitterDistance)
         Berechnung_Layout()
