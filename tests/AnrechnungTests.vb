@@ -72,12 +72,7 @@ Public Class AnrechnungTests
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
                                     ' Angelegenheit I: Geschäftsgebühr 1,0 aus 6.000 € = 414,00 €
                                     GebuehrenTests.Knoten_klicken(frm, "Außergerichtliche Tätigkeit - Teil 2")
-                                    Testumgebung.Bedienen(Of frmWert)(Sub(f)
-                                                                          f.txtGebuhrenSatz.Text = "1,0"
-                                                                          f.txtWert.Text = "6000"
-                                                                          f.btnOK.PerformClick()
-                                                                      End Sub)
-                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 2300 Geschäftsgebühr")
+                                    GebuehrenTests.Wertgebuehr_eintragen(frm, "VV 2300 Geschäftsgebühr", "6000", "1,0")
                                     frm.tabAngelegenheiten.SelectedTab = frm.tpAngelegenheitNeu
                                     Application.DoEvents()
                                     GebuehrenTests.Knoten_klicken(frm, "Erster Rechtszug - Teil 3")

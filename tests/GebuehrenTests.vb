@@ -18,8 +18,9 @@ Public Class GebuehrenTests
         Testumgebung.Aufrufen(frm, "lvAuswahl2_Click", frm.lvAuswahl2, EventArgs.Empty)
     End Sub
 
-    Friend Shared Sub Wertgebuehr_eintragen(frm As frmStrafkosten, strText As String, strWert As String)
+    Friend Shared Sub Wertgebuehr_eintragen(frm As frmStrafkosten, strText As String, strWert As String, Optional strSatz As String = "")
         Testumgebung.Bedienen(Of frmWert)(Sub(f)
+                                              If strSatz <> "" Then f.txtGebuhrenSatz.Text = strSatz
                                               f.txtWert.Text = strWert
                                               f.btnOK.PerformClick()
                                           End Sub)

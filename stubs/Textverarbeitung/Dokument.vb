@@ -39,6 +39,14 @@ Public Class clsTabelle
     ''' <summary>Die Tabelle steht vor dem Zeichen an dieser Stelle</summary>
     Public Stelle As clsStelle
     Public ReadOnly Zeilen As New List(Of List(Of String))
+
+    ''' <summary>intAnzahl leere Zeilen mit den Zellen der Zeile intMuster an der Stelle intIndex einfügen (beide 0-basiert)</summary>
+    Public Sub Zeilen_einfuegen(intIndex As Integer, intAnzahl As Integer, intMuster As Integer)
+        Dim intZellen = Zeilen(intMuster).Count
+        For i = 1 To intAnzahl
+            Zeilen.Insert(intIndex, Enumerable.Repeat("", intZellen).ToList)
+        Next
+    End Sub
 End Class
 
 Public Class clsKaestchen

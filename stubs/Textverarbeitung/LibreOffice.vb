@@ -353,9 +353,7 @@ Public Class LOTabelle
     End Function
     ''' <summary>nCount leere Zeilen mit den Zellen der Zeile nIndex (0-basiert) an dieser Stelle einfügen</summary>
     Public Sub insertByIndex(nIndex As Integer, nCount As Integer)
-        For i = 1 To nCount
-            t.Zeilen.Insert(nIndex, Enumerable.Repeat("", t.Zeilen(nIndex).Count).ToList)
-        Next
+        t.Zeilen_einfuegen(nIndex, nCount, nIndex)
     End Sub
     ''' <summary>Zelle wie "B5": Spalte als Buchstabe, Zeile 1-basiert</summary>
     Public Function getCellByName(aCellName As String) As LOZelle

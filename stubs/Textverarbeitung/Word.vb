@@ -312,9 +312,7 @@ Public Class WordAuswahl
         TypeText(clsDokument.Rtf_Text(FileName))
     End Sub
     Public Sub InsertRowsBelow(NumRows As Integer)
-        For i = 1 To NumRows
-            Bereich.Tabelle.Zeilen.Insert(Bereich.Zeile, Enumerable.Repeat("", Bereich.Tabelle.Zeilen(Bereich.Zeile - 1).Count).ToList)
-        Next
+        Bereich.Tabelle.Zeilen_einfuegen(Bereich.Zeile, NumRows, Bereich.Zeile - 1)
     End Sub
 End Class
 
