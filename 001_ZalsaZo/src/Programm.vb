@@ -294,7 +294,7 @@ Module Programm
                 If strGeschaeftszeichen <> "" OrElse strAuftraggeberVoll <> "" Then
                     lstNeu.Add(New KeyValuePair(Of String, String)(strGeschaeftszeichen, strAuftraggeberVoll))
                 End If
-            Catch ex As IO.IOException
+            Catch ex As Exception When TypeOf ex Is UnauthorizedAccessException OrElse TypeOf ex Is IO.IOException
 
             End Try
         Next
