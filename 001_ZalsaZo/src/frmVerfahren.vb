@@ -310,7 +310,7 @@ Public Class frmVerfahren
         ' The warning appears only when a period of 10 minutes or more is newly entered or
         ' changed. Saving an unchanged period again does not ask a second time.
         If takt >= 10 AndAlso takt <> Verfahren.Takt Then
-            If MsgBox("Es liegen diverse Entscheidungen vor, die einen Takt von angefangenen 15 Minuten für unzulässig halten, da sie den Mandanten unangemessen benachteiligen können. Dies gilt sogar für Unternehmer (OLG Düsseldorf v. 13.01.2026 - 24 U 65/22)." & vbCrLf & vbCrLf & "Trotzdem berechnen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, TITEL) <> MsgBoxResult.Yes Then
+            If MsgBox("Es liegen diverse Entscheidungen vor, die einen Takt von angefangenen 15 Minuten für unzulässig halten, da sie den Mandanten unangemessen benachteiligen können. Dies gilt sogar für Unternehmer (OLG Düsseldorf v. 13.01.2026 - 24 U 65/22)." & vbCrLf & vbCrLf & "Trotzdem berechnen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.DefaultButton2, TITEL) <> MsgBoxResult.Yes Then
                 txtTakt.Focus()
                 Exit Sub
             End If
