@@ -560,7 +560,7 @@ Public Class frmZeiterfassung
         ' Auto-minimize needs a running time, 60 seconds without input, and a window that is not
         ' disabled. It is disabled while a modal dialog is open. The activity prompt must also be
         ' closed.
-        If WindowState = FormWindowState.Minimized OrElse Not Enabled OrElse pnlTaetigkeit.Visible Then Return
+        If WindowState = FormWindowState.Minimized OrElse Not IsHandleCreated OrElse Not IsWindowEnabled(Handle) OrElse pnlTaetigkeit.Visible Then Return
         If stand.Laufender_Eintrag(Personenname) Is Nothing Then Return
         If (Date.UtcNow - datLetzteEingabe).TotalSeconds < 60 Then Return
         WindowState = FormWindowState.Minimized
@@ -1030,6 +1030,10 @@ Public Class frmZeiterfassung
 
     <DllImport("user32.dll")>
     Private Shared Function IsIconic(hWnd As IntPtr) As Boolean
+    End Function
+
+    <DllImport("user32.dll")>
+    Private Shared Function IsWindowEnabled(hWnd As IntPtr) As Boolean
     End Function
 
     Private Sub RVG_oeffnen(sender As Object, e As EventArgs)

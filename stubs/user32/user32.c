@@ -2,7 +2,8 @@
  * Stand-in for Windows' user32.dll under Mono (plain stand-in, not the Windows library).
  * Mono loads libuser32.so from the program's folder for DllImport("user32.dll").
  * There are no Win32 windows here: every function reports plainly that nothing was done,
- * except RegisterWindowMessageW, which hands out a stable number per message name.
+ * except RegisterWindowMessageW, which hands out a stable number per message name, and
+ * IsWindowEnabled, which finds every window enabled.
  */
 #include <stdint.h>
 #include <stdlib.h>
@@ -50,6 +51,7 @@ int PostMessageW(void *hWnd, int msg, intptr_t wParam, intptr_t lParam) { return
 int AllowSetForegroundWindow(int processId) { return 0; }
 int SetForegroundWindow(void *hWnd) { return 0; }
 int IsIconic(void *hWnd) { return 0; }
+int IsWindowEnabled(void *hWnd) { return 1; }
 int ShowWindow(void *hWnd, int nCmdShow) { return 0; }
 void *MonitorFromWindow(void *hWnd, int flags) { return NULL; }
 int SetWindowPos(void *hWnd, void *after, int x, int y, int cx, int cy, int flags) { return 0; }
