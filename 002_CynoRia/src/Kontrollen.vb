@@ -18,8 +18,17 @@ Public Class LawRahmen : Inherits GroupBox
 
     Protected Overrides Sub OnFontChanged(ByVal e As System.EventArgs)
         ' Clearing the cached title font makes the next paint rebuild it with the new point size.
+        fntTitel?.Dispose()
         fntTitel = Nothing
         MyBase.OnFontChanged(e)
+    End Sub
+
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        If disposing Then
+            fntTitel?.Dispose()
+            fntTitel = Nothing
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
