@@ -120,6 +120,7 @@ Public Class LawHinweisbereich : Inherits Control
     End Function
 
     Protected Overrides Sub OnFontChanged(e As EventArgs)
+        If Me.fntFett IsNot Nothing Then Me.fntFett.Dispose()
         Me.fntFett = Nothing : MyBase.OnFontChanged(e)
     End Sub
 
