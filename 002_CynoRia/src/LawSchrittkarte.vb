@@ -208,6 +208,7 @@ Public Class LawSchrittkarte
     Public Sub Anpassen(intMaxBreite As Integer)
         ' The cached title font depends on Nummer. It is dropped here so a changed Nummer takes
         ' effect when Anpassen runs.
+        If fntTitel IsNot Nothing Then fntTitel.Dispose()
         fntTitel = Nothing
         Dim intSeite As Integer = CInt(14 * F)
         Dim intY As Integer = CInt((If(Kompakt, 8, 12)) * F)
@@ -229,7 +230,7 @@ Public Class LawSchrittkarte
             intTextbreite = Math.Max(intTextbreite, Math.Min(intText, grB.Width))
             ' The height is re-measured at the final column width, which is the width OnPaint
             ' wraps at. Measuring at the wider intText could give too few lines.
-            intTexth += CInt(4 * F) + TextRenderer.MeasureText(Beschreibung, Font, New Size(Math.Max(intTextbreite, 1), 0), flags).Height
+            intTexth += CInt(4 * F) + TextRenderer.MeasureText(Beschreibung, Font, New Size(Math.Max(Math.Min(intTextbreite, intText), 1), 0), flags).Height
         End If
         If BeendenAnzeigen Then intTexth += CInt(12 * F) + Knopfhoehe
 
@@ -416,6 +417,7 @@ Public Class LawSchrittkarte
     End Sub
 
     Protected Overrides Sub OnFontChanged(e As EventArgs)
+        If fntTitel IsNot Nothing Then fntTitel.Dispose()
         fntTitel = Nothing
         MyBase.OnFontChanged(e)
     End Sub
