@@ -21,45 +21,48 @@ Public Class clsGebuehren
             ' An empty path skips reading, so an all-empty array is returned after the message.
             If DateiGebuehren <> "" Then 'Wenn sie da ist wird eingelesen:
                 MeinParser = My.Computer.FileSystem.OpenTextFieldParser(DateiGebuehren)
+                Try
+                    MeinParser.TextFieldType = FieldType.Delimited
+                    MeinParser.Delimiters = New String() {";"}
 
-                MeinParser.TextFieldType = FieldType.Delimited
-                MeinParser.Delimiters = New String() {";"}
-
-                intZaehler = 0
-                While Not MeinParser.EndOfData
-                    Try
-                        ' Checked before reading, so the row index never passes 500 and the
-                        ' message names 501 fees.
-                        If intZaehler > UBound(strArrays) Then
-                            MsgBox("Die Datei 'Gebuehren.txt' enthält mehr als " & CStr(UBound(strArrays) + 1) & " Gebühren." & vbCrLf &
-                                   "Die weiteren Gebühren werden nicht eingelesen.", MsgBoxStyle.Critical, "QuanoBex RVG premium: Gebühren einlesen")
-                            Exit While
-                        End If
-                        ' A line needs at least five fields; fields 5 to 8 are optional and any
-                        ' beyond 8 are ignored.
-                        strZeilenfeld = MeinParser.ReadFields
-                        strArrays(intZaehler, 0) = strZeilenfeld(0) 'VV
-                        strArrays(intZaehler, 1) = strZeilenfeld(1) 'Bezeichnung
-                        strArrays(intZaehler, 2) = strZeilenfeld(2) 'Gebu. 1,0
-                        strArrays(intZaehler, 3) = strZeilenfeld(3) 'Gebu. 1,3
-                        strArrays(intZaehler, 4) = strZeilenfeld(4) 'Gebu. 1,5
-                        If strZeilenfeld.Length > 5 Then
-                            strArrays(intZaehler, 5) = strZeilenfeld(5) 'Kommentar1
-                        End If
-                        If strZeilenfeld.Length > 6 Then
-                            strArrays(intZaehler, 6) = strZeilenfeld(6) 'Kommentar 2
-                        End If
-                        If strZeilenfeld.Length > 7 Then
-                            strArrays(intZaehler, 7) = strZeilenfeld(7) 'Tag
-                        End If
-                        If strZeilenfeld.Length > 8 Then
-                            strArrays(intZaehler, 8) = strZeilenfeld(8) ' Hinweis zur aktuellen Änderung
-                        End If
-                        intZaehler = intZaehler + 1
-                    Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
-                        MsgBox("Die Zeile " & ex.Message & "ist nicht valide und wird übersprungen.")
-                    End Try
-                End While
+                    intZaehler = 0
+                    While Not MeinParser.EndOfData
+                        Try
+                            ' Checked before reading, so the row index never passes 500 and the
+                            ' message names 501 fees.
+                            If intZaehler > UBound(strArrays) Then
+                                MsgBox("Die Datei 'Gebuehren.txt' enthält mehr als " & CStr(UBound(strArrays) + 1) & " Gebühren." & vbCrLf &
+                                       "Die weiteren Gebühren werden nicht eingelesen.", MsgBoxStyle.Critical, "QuanoBex RVG premium: Gebühren einlesen")
+                                Exit While
+                            End If
+                            ' A line needs at least five fields; fields 5 to 8 are optional and any
+                            ' beyond 8 are ignored.
+                            strZeilenfeld = MeinParser.ReadFields
+                            strArrays(intZaehler, 0) = strZeilenfeld(0) 'VV
+                            strArrays(intZaehler, 1) = strZeilenfeld(1) 'Bezeichnung
+                            strArrays(intZaehler, 2) = strZeilenfeld(2) 'Gebu. 1,0
+                            strArrays(intZaehler, 3) = strZeilenfeld(3) 'Gebu. 1,3
+                            strArrays(intZaehler, 4) = strZeilenfeld(4) 'Gebu. 1,5
+                            If strZeilenfeld.Length > 5 Then
+                                strArrays(intZaehler, 5) = strZeilenfeld(5) 'Kommentar1
+                            End If
+                            If strZeilenfeld.Length > 6 Then
+                                strArrays(intZaehler, 6) = strZeilenfeld(6) 'Kommentar 2
+                            End If
+                            If strZeilenfeld.Length > 7 Then
+                                strArrays(intZaehler, 7) = strZeilenfeld(7) 'Tag
+                            End If
+                            If strZeilenfeld.Length > 8 Then
+                                strArrays(intZaehler, 8) = strZeilenfeld(8) ' Hinweis zur aktuellen Änderung
+                            End If
+                            intZaehler = intZaehler + 1
+                        Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
+                            MsgBox("Die Zeile " & ex.Message & "ist nicht valide und wird übersprungen.")
+                        End Try
+                    End While
+                Finally
+                    MeinParser.Close()
+                End Try
             Else
                 MsgBox("Die Datei 'Gebuehren.txt' wurde im Einstellungspfad nicht gefunden.", MsgBoxStyle.Critical, "QuanoBex RVG premium: Datei Programmdatei nicht gefunden")
             End If
