@@ -96,16 +96,20 @@ Public Class AdressbuchTests
                                     Assert.Equal("Hauptstraße 1", frm.txtKaeufer_Strasse.Text)
                                     Assert.Equal(2, modAdressbuch.Adressen_laden().Count)
 
-                                    ' Löschen
+                                    ' Geänderte Adresse beim Wechsel speichern: markiert bleibt der angeklickte Eintrag, und den löscht "Löschen"
                                     Testumgebung.Bedienen(Of frmAdressbuch)(Sub(f)
-                                                                                f.txtSuche.Text = "Alt"
-                                                                                f.lvAdressen.Items(0).Selected = True
+                                                                                f.lvAdressen.Items.Cast(Of ListViewItem).Single(Function(i) i.Text.Contains("Muster")).Selected = True
+                                                                                f.txtOrt.Text = "Neustadt"
+                                                                                Testumgebung.Antworten.Enqueue(DialogResult.Yes)
+                                                                                f.lvAdressen.Items.Cast(Of ListViewItem).Single(Function(i) i.Text.Contains("Alt")).Selected = True
+                                                                                Assert.Contains("Alt", f.lvAdressen.SelectedItems(0).Text)
+                                                                                Assert.Equal("Berlin", f.txtOrt.Text)
                                                                                 Testumgebung.Antworten.Enqueue(DialogResult.Yes)
                                                                                 f.cmdLoeschen.PerformClick()
                                                                                 f.Close()
                                                                             End Sub)
                                     frm.frEmpfaenger.Controls.OfType(Of Button).Single(Function(b) b.Text = "&Adressbuch …").PerformClick()
-                                    Assert.Equal({"Muster"}, modAdressbuch.Adressen_laden().Select(Function(a) a.Name).ToArray)
+                                    Assert.Equal({"Muster Neustadt"}, modAdressbuch.Adressen_laden().Select(Function(a) a.Name & " " & a.Ort).ToArray)
                                 End Sub)
     End Sub
 End Class

@@ -322,6 +322,10 @@ Public Class frmAdressbuch
             Exit Sub
         End If
 
+        ' Saving refills the list and selects the stored entry, so the clicked entry is selected
+        ' again.
+        Eintrag_markieren(strId)
+
         ' Neue Eintragsdaten einsetzen
         Dim adrNeu As clsAdresse = lstAlle.Find(Function(adr) adr.Id = strId)
         ' Only a copy is shown. Edits in the fields never touch the entry in lstAlle until
