@@ -132,9 +132,9 @@ Public Class frmAutoUpdate
 
     Private Function TestInternetConnection() As Boolean
         Try
-            Dim myPing As New Net.NetworkInformation.Ping()
-            myPing.Send("kanzleisoftware.example")
-            TestInternetConnection = True
+            Using myPing As New Net.NetworkInformation.Ping()
+                TestInternetConnection = (myPing.Send("kanzleisoftware.example").Status = Net.NetworkInformation.IPStatus.Success)
+            End Using
         Catch ex As Exception
             TestInternetConnection = False
         End Try
