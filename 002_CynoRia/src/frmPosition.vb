@@ -242,6 +242,8 @@ Public Class frmPosition
 
         AddHandler btnOK.Click, AddressOf btnOK_Click
         AddHandler Me.Shown, Sub()
+                                 If (Me.Startbereich = "Erhoehung" AndAlso grpErhoehung.Enabled) OrElse
+                                    (Me.Startbereich = "Anrechnung" AndAlso grpAnrechnung.Enabled) Then Exit Sub
                                  For Each txtZahl As TextBox In {txtSatz, txtWert, txtBetrag}
                                      If txtZahl.Enabled Then
                                          txtZahl.Focus()
