@@ -348,7 +348,7 @@ Partial Public Class frmStrafkosten
             dgvGebuehren.CurrentCell = objZelle
         End If
         intZeilenhoehe = dgvGebuehren.Top + dgvGebuehren.Height
-        lblRegelverguetung.SetBounds(Px(20), intZeilenhoehe + Px(12), dgvGebuehren.Width, Px(40))
+        lblRegelverguetung.SetBounds(dgvGebuehren.Left, intZeilenhoehe + Px(12), dgvGebuehren.Width, Px(40))
         PanelBerechnung.Invalidate(True)
     End Sub
     Public Sub Neu_Rechnen()
