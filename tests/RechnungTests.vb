@@ -45,10 +45,25 @@ Public Class RechnungTests
                                     GebuehrenTests.Gebuehr_klicken(frm, "VV 7003-7006 Fahrtkosten, Tage- und Abwesenheitsgeld, sonstige Auslagen")
                                     Assert.True(frm.fr7003_7006.Visible)
                                     frm.txt7003_km.Text = "99,2"
-                                    ' angefangene Kilometer zählen voll: 100 km zu 0,42 €
+                                    ' im Feld bleibt die Eingabe stehen; beim Verlassen zählen angefangene Kilometer voll: 100 km zu 0,42 €
+                                    Assert.Equal("99,2", frm.txt7003_km.Text)
+                                    frm.txtReisebeschreibung.Focus()
                                     Assert.Equal("42,00", frm.txt7003_Betrag.Text)
                                     ' 240 € + 20 € (Nr. 7002) + 42 € = 302 €, dazu 19 % Umsatzsteuer
                                     Assert.Equal("359,38 €", frm.txtSummeTotal.Text)
+                                    ' 4,5 Stunden Abwesenheit liegen über 4 Stunden: 50 € statt 30 €
+                                    frm.txtReisebeschreibung.Text = "Hauptverhandlung"
+                                    frm.txtAbwesenheit.Text = "4,5"
+                                    frm.cmdHinzufuegen.PerformClick()
+                                    Assert.Equal("50,00", frm.lvReisekosten.Items(0).SubItems(3).Text)
+                                    Dim strSumme As String = frm.txtSummeTotal.Text
+                                    ' Dokumentenpauschale für eine Datei; "Verwerfen" nimmt sie aus der Summe wieder heraus
+                                    GebuehrenTests.Gebuehr_klicken(frm, "VV 7000 - Nr.2 Dokumentenpauschale (elektronische Dateien)")
+                                    frm.txt7000_2.Text = "1"
+                                    Testumgebung.Aufrufen(frm, "txt7000_2_Leave", frm.txt7000_2, EventArgs.Empty)
+                                    Assert.NotEqual(strSumme, frm.txtSummeTotal.Text)
+                                    frm.cmdDateiversendungverwerfen.PerformClick()
+                                    Assert.Equal(strSumme, frm.txtSummeTotal.Text)
                                 End Sub)
     End Sub
 

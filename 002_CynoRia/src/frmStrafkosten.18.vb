@@ -226,6 +226,7 @@ Partial Public Class frmStrafkosten
         txt7000_2_Arbeitsgang.Text = 0
         txtArbeitsgang.Text = 0
         dblDateiversendung = 0
+        Call Neu_Rechnen()
     End Sub
 
     Private Sub cmd7000_2_Begruendung_Click(sender As Object, e As EventArgs) Handles cmd7000_2_Begruendung.Click
@@ -359,11 +360,12 @@ Partial Public Class frmStrafkosten
     End Sub
 
     ''' <summary>
-    ''' Every keystroke runs the full check and recalculation. Writing the rounded value back can
-    ''' raise TextChanged and re-enter this handler.
+    ''' Changes made while the box has no focus run the full check and recalculation. Typed input
+    ''' is checked when the box loses the focus. Writing the rounded value back can raise
+    ''' TextChanged and re-enter this handler.
     ''' </summary>
     Private Sub txt7003_km_TextChanged(sender As Object, e As EventArgs) Handles txt7003_km.TextChanged
-        Call txt7003_km_LostFocus(sender, e)
+        If Not txt7003_km.Focused Then Call txt7003_km_LostFocus(sender, e)
     End Sub
 
     Private Sub txt7003_km_MouseUp(sender As Object, e As Windows.Forms.MouseEventArgs) Handles txt7003_km.MouseUp
@@ -475,14 +477,14 @@ Partial Public Class frmStrafkosten
     End Sub
 
     Private Sub Reisekosten_ermitteln()
-        ' CLng rounds half to even, so 4.5 hours count as 4 and fall in the first band, while 5.5
-        ' count as 6. Text that is not numeric raises an exception here.
-        Dim intStunden = CLng(txtAbwesenheit.Text)
+        ' The hours are compared without rounding, so 4.5 hours fall in the second band. Text
+        ' that is not numeric raises an exception here.
+        Dim dblStunden = CDbl(txtAbwesenheit.Text)
         Select Case intRVG
             Case 2004
                 ' Bands: zero or less earns nothing, up to 4 hours the first rate, up to 8 the
                 ' second, above 8 the third.
-                Select Case intStunden
+                Select Case dblStunden
                     Case Is <= 0
                         dblAbwesenheitsgeld = 0
                     Case Is <= 4
@@ -493,7 +495,7 @@ Partial Public Class frmStrafkosten
                         dblAbwesenheitsgeld = dbl7005_3
                 End Select
             Case 2013
-                Select Case intStunden
+                Select Case dblStunden
                     Case Is <= 0
                         dblAbwesenheitsgeld = 0
                     Case Is <= 4
@@ -504,7 +506,7 @@ Partial Public Class frmStrafkosten
                         dblAbwesenheitsgeld = dbl7005_3_2013
                 End Select
             Case 2021, 2025
-                Select Case intStunden
+                Select Case dblStunden
                     Case Is <= 0
                         dblAbwesenheitsgeld = 0
                     Case Is <= 4
