@@ -229,9 +229,11 @@ Err_Liquidation_neu:
             If Len(.FileName) <> 0 Then ' Eine Datei ausgesucht
                 strDatei = .FileName
             Else
+                .Dispose()
                 Exit Sub
             End If
         End With
+        OpenFileDialogMusterRechnung.Dispose()
 
         ' The form is reset only after a file is chosen and before loading, so values from the
         ' previous invoice cannot mix with the template.
@@ -271,9 +273,11 @@ Err_Liquidation_neu:
             If Len(.FileName) <> 0 Then ' Eine Datei ausgesucht
                 strDatei = .FileName
             Else
+                .Dispose()
                 Exit Sub
             End If
         End With
+        OpenFileDialogRechnung.Dispose()
 
         ' The reset happens only once a file is chosen.
         ToolStripButtonNeu_Click(sender, e)
