@@ -75,7 +75,7 @@ Partial Public Class frmStrafkosten
                 strZeile = LineInput(intDateinummer)
                 txtPauschalverguetung_Erlaeuterung.Text = strZeile
                 strZeile = LineInput(intDateinummer)
-                txtPauschalverguetung_Betrag.Text = Format(CDbl(strZeile), "#,##.00")
+                txtPauschalverguetung_Betrag.Text = Format(CDbl(strZeile), "#,##0.00")
             End If
             Zeitverguetung_ausrechnen()
         End If
