@@ -32,6 +32,7 @@ Partial Public Class frmStrafkosten
                     ' AsTemplate False opens the template file itself for editing, not a new
                     ' untitled document based on it.
                     objPropertyValue(0) = MakePropertyValue("AsTemplate", False)
+                    objPropertyValue(0).Value = False
                     ' Dir returns an empty string when the file is missing, so the URL is built
                     ' only for an existing template.
                     If Dir(strStrafkostenVorlagenPfad & "\" & modVariablen.strVorlage) <> "" Then
@@ -56,6 +57,7 @@ Partial Public Class frmStrafkosten
 
             Me.Cursor = Cursors.Arrow
         Catch ex As Exception
+            Me.Cursor = Cursors.Arrow
             Call clsErrorReport.Log2SysTemp(ex, True)
         End Try
     End Sub
