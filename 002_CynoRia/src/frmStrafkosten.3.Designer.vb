@@ -535,7 +535,7 @@ Partial Class frmStrafkosten
         Me.txtZeitverguetung_Beschreibung.Location = New System.Drawing.Point(400, 30)
         Me.txtZeitverguetung_Beschreibung.MaxDropDownItems = 15
         Me.txtZeitverguetung_Beschreibung.Name = "txtZeitverguetung_Beschreibung"
-        Me.txtZeitverguetung_Beschreibung.Size = New System.Drawing.Size(395, 23)
+        Me.txtZeitverguetung_Beschreibung.Size = New System.Drawing.Size(208, 23)
         Me.txtZeitverguetung_Beschreibung.TabIndex = 9
         '
         'cmdTaetigkeitenBearbeiten
