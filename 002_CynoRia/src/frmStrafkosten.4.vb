@@ -131,7 +131,7 @@ Partial Public Class frmStrafkosten
 
         Dim ndKnoten As TreeNode
         Dim Zeile As String
-        Dim intLaenge As Integer, intVersatz As Integer
+        Dim intLaenge As Integer, intVersatz As Integer, intFreeFile As Integer
         Dim strKnotenPfad As String, strKnotenPfadSicher As String, strKnotenPfadSicher1 As String
 
         ' Knoten einlesen
@@ -149,7 +149,7 @@ Partial Public Class frmStrafkosten
             strKnotenPfadSicher = ""
             strKnotenPfadSicher1 = ""
 
-            Dim intFreeFile As Integer = FreeFile()
+            intFreeFile = FreeFile()
 
             FileOpen(intFreeFile, objErweiterteEinstellungen("RVG_" & intRVG & _
             "\" & "Straf_Ordner.txt"), OpenMode.Input)
@@ -218,6 +218,7 @@ Partial Public Class frmStrafkosten
             Loop
 
             FileClose(intFreeFile)
+            intFreeFile = 0
 
         Else
             MsgBox("Die Systemdatei 'Straf_Ordner.txt' wurde entfernt. Bitte korrigieren Sie dies.", _
@@ -272,6 +273,7 @@ Partial Public Class frmStrafkosten
         Exit Sub
 
 Fehler:
+        If intFreeFile <> 0 Then FileClose(intFreeFile)
         MsgBox("Das Programm hat folgenden Fehler gemeldet: " & vbNewLine & Err.Description, MsgBoxStyle.Critical, _
         "QuanoBex RVG premium: Fehlermeldung Gebühren einlesen")
 
