@@ -332,7 +332,7 @@ Partial Class frmStrafkosten
         '
         Me.lblPflichtverteidigung.BackColor = System.Drawing.Color.Red
         Me.lblPflichtverteidigung.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblPflichtverteidigung.ForeColor = System.Drawing.Color.Red
+        Me.lblPflichtverteidigung.ForeColor = System.Drawing.Color.White
         Me.lblPflichtverteidigung.Margin = New System.Windows.Forms.Padding(0, 5, 0, 2)
         Me.lblPflichtverteidigung.Name = "lblPflichtverteidigung"
         Me.lblPflichtverteidigung.Size = New System.Drawing.Size(174, 22)
