@@ -180,6 +180,7 @@ Public Class frmTextbausteinverwaltung
             mtx = New clsMustertext With {.Gebiet = strGebiet,
                                           .Ordner = strOrdner}
             objSammlung.Texte.Add(mtx)
+            objAktuell = mtx
         ElseIf mtx.Herkunft <> "eigen" Then
             ' Vorab vorhandener Mustertext - als vom Anwender geändert kennzeichnen, sofern Inhalt geändert:
             If mtx.Text <> rtfMustertextEditor.Text OrElse
