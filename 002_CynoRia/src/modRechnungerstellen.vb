@@ -899,7 +899,7 @@ End Sub
                                     End If
                                 End If
 
-                                If CDbl(frmStrafkosten.txt7000_1a_farbig.Text) <> 0 Then
+                                If frmStrafkosten.txt7000_1a_farbig.Text <> "" AndAlso CDbl(frmStrafkosten.txt7000_1a_farbig.Text) <> 0 Then
                                     strKopierkosten = strKopierkosten & vbTab & "a. aus Gerichts- u. Behördenakten / Anzahl farbig: " & vbTab & vbTab & vbTab & frmStrafkosten.txt7000_1a_farbig.Text & vbNewLine
                                 End If
 
@@ -909,7 +909,7 @@ End Sub
                                     End If
                                 End If
 
-                                If CDbl(frmStrafkosten.txt7000_1b_farbig.Text) <> 0 Then
+                                If frmStrafkosten.txt7000_1b_farbig.Text <> "" AndAlso CDbl(frmStrafkosten.txt7000_1b_farbig.Text) <> 0 Then
                                     strKopierkosten = strKopierkosten & vbTab & "b. nach Aufforderung o. wegen Vorschrift / Anzahl farbig: " & vbTab & vbTab & frmStrafkosten.txt7000_1b_farbig.Text & vbNewLine
                                 End If
 
@@ -919,7 +919,7 @@ End Sub
                                     End If
                                 End If
 
-                                If CDbl(frmStrafkosten.txt7000_1c_farbig.Text) <> 0 Then
+                                If frmStrafkosten.txt7000_1c_farbig.Text <> "" AndAlso CDbl(frmStrafkosten.txt7000_1c_farbig.Text) <> 0 Then
                                     strKopierkosten = strKopierkosten & vbTab & "c. zur Unterrichtung des Auftraggebers / Anzahl farbig: " & vbTab & vbTab & vbTab & frmStrafkosten.txt7000_1c_farbig.Text & vbNewLine
                                 End If
 
@@ -929,7 +929,7 @@ End Sub
                                     End If
                                 End If
 
-                                If CDbl(frmStrafkosten.txt7000_1d_farbig.Text) <> 0 Then
+                                If frmStrafkosten.txt7000_1d_farbig.Text <> "" AndAlso CDbl(frmStrafkosten.txt7000_1d_farbig.Text) <> 0 Then
                                     strKopierkosten = strKopierkosten & vbTab & "d. im Einverständnis mit dem Auftraggeber / Anzahl farbig: " & vbTab & vbTab & frmStrafkosten.txt7000_1d_farbig.Text & vbNewLine
                                 End If
 
