@@ -8,8 +8,8 @@ Public Class TextbausteinTests
         Testumgebung.Ausfuehren(Sub()
                                     Dim frm = Testumgebung.Hauptfenster_oeffnen()
                                     Testumgebung.Bedienen(Of frmTextbausteinverwaltung)(Sub(f)
-                                                                                            ' Baustein "Rechnung" ist gewählt
-                                                                                            f.rtfBausteineditor.Text = "Für meine Tätigkeit berechne ich:"
+                                                                                            ' Baustein "Rechnung" ist gewählt, mit einer Leerzeile am Anfang
+                                                                                            f.rtfBausteineditor.Text = vbLf & "Für meine Tätigkeit berechne ich:"
                                                                                             f.cmdSpeichern.PerformClick()
                                                                                             f.txtFaelligkeit.Text = "Zahlbar ohne Abzug bis zum"
                                                                                             f.cmdFaelligkeitSpeichern.PerformClick()
@@ -23,7 +23,7 @@ Public Class TextbausteinTests
                                     frm.ToolStripButtonTextbausteinverwaltung.PerformClick()
                                     ' wieder lesen wie beim nächsten Start
                                     modTextbausteine.Textbausteine_lesen()
-                                    Assert.Equal("Für meine Tätigkeit berechne ich:", modTextbausteine.Baustein("Rechnung"))
+                                    Assert.Equal(vbCrLf & "Für meine Tätigkeit berechne ich:", modTextbausteine.Baustein("Rechnung"))
                                     Assert.Equal("Zahlbar ohne Abzug bis zum", modTextbausteine.Baustein("Faelligkeitsformulierung"))
                                     Assert.Contains(modMustertexte.Mustertexte_laden().Texte, Function(t) t.Name = "Umfangreiche Akte" AndAlso t.Text = "Die Akte umfasst mehr als 500 Blatt.")
 
