@@ -303,6 +303,7 @@ err_cursor:
         ' so that a new instance is started below.
         On Error Resume Next
         WordApp = GetObject(, "Word.Application")
+        On Error GoTo err_werte
         If TypeOf WordApp Is Object Then
             'Cursor einfügen
             If WordApp.Documents.Count >= 1 And bolCursor = False Then
@@ -331,6 +332,7 @@ err_cursor:
         End If
 
         'Word starten, falls nicht vorhanden
+        On Error Resume Next
         If WordApp Is Nothing Then
             WordApp = CreateObject("Word.Application")
         End If
@@ -476,9 +478,8 @@ err_cursor:
             End With
         Else
 ' Reached directly by the jump above when Word already shows a window with one of the two
-' captions. That skips the template, the bookmark check, the address and the invoice number. The
-' error mode is still Resume Next from above, so failing steps here are skipped silently instead
-' of going to err_werte.
+' captions. That skips the template, the bookmark check, the address and the invoice number.
+' Failing steps here go to err_werte.
 werte_uebernehmen:
             WordApp.ActiveDocument.Bookmarks("Berechnung").Select
             strSchriftartname = WordApp.selection.font.name
@@ -499,18 +500,19 @@ werte_uebernehmen:
             End With
         End If
 
-' Reached directly from the cursor check with Resume Next still active, so this block also runs
-' without error reporting. The invoice number is not written back on this path.
+' Reached directly from the cursor check; failing steps here go to err_werte. The invoice number
+' is not written back on this path.
 cursor_einfuegen:
         ' Wenn Workflow dorthin weiter gegeben wird, die Rechnung in die Leerzeile einfügen
         If bolCursor = True Then
             With WordApp.Selection
                 strSchriftartname = WordApp.selection.font.name
                 dblSchriftgroesse = WordApp.selection.font.size
+                Dim lngCursorStart As Integer = .Start
                 .InsertFile(FileName:=strStrafkostenDocPfad & "straftemp.rtf")
                 .TypeParagraph()
                 WordApp.ActiveDocument.Bookmarks.Add(Name:="temp")
-                With WordApp.activedocument.range(start:=WordApp.ActiveDocument.Bookmarks("Berechnung").range.start _
+                With WordApp.activedocument.range(start:=lngCursorStart _
                     , End:=WordApp.ActiveDocument.Bookmarks("temp").range.end)
                     .select
                 End With
