@@ -89,6 +89,7 @@ Friend Class clsSegmentRenderer
       ' The bold font is cached per base font and rebuilt only when a different font arrives.
       If fntFett Is Nothing OrElse Not fnt.Equals(fntFettBasis) Then
          fntFettBasis = fnt
+         If fntFett IsNot Nothing Then fntFett.Dispose()
          fntFett = New Font(fnt, FontStyle.Bold)
       End If
       Return fntFett
