@@ -98,12 +98,12 @@ Friend Class clsSegmentRenderer
    Protected Overrides Sub OnRenderItemText(e As ToolStripItemTextRenderEventArgs)
       ' This flag is true only for a checked button, which gets the bold font and the main text
       ' colour.
-      Dim strText As Boolean = (TypeOf e.Item Is ToolStripButton AndAlso TryCast(e.Item, ToolStripButton).Checked)
-      Dim strSchrift As Font = If(strText, Fett(e.TextFont), e.TextFont)
-      Dim strAngepasst As Rectangle = New Rectangle(Point.Empty, e.Item.Size)
+      Dim bolAktiv As Boolean = (TypeOf e.Item Is ToolStripButton AndAlso TryCast(e.Item, ToolStripButton).Checked)
+      Dim fntSchrift As Font = If(bolAktiv, Fett(e.TextFont), e.TextFont)
+      Dim rcAngepasst As Rectangle = New Rectangle(Point.Empty, e.Item.Size)
       ' Text is centred in the whole item rather than in the text rectangle supplied by the base
       ' class. HidePrefix keeps "&" from showing and hides mnemonic underlines.
-      TextRenderer.DrawText(e.Graphics, e.Text, strSchrift, strAngepasst, If(strText, Farbe.Schrift, Farbe.Nebentext), TextFormatFlags.HidePrefix Or TextFormatFlags.HorizontalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.VerticalCenter)
+      TextRenderer.DrawText(e.Graphics, e.Text, fntSchrift, rcAngepasst, If(bolAktiv, Farbe.Schrift, Farbe.Nebentext), TextFormatFlags.HidePrefix Or TextFormatFlags.HorizontalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.VerticalCenter)
    End Sub
 
 End Class

@@ -328,12 +328,12 @@ Fehler:
     ''' </summary>
     Private Function Satzgebuehr_neu_berechnen(intAnzahl As Integer) As Boolean
         Dim strText As String
-        Dim dblBetrag As Double
-        Dim dblSchwelle As Double
+        Dim dblSatz As Double
+        Dim dblWert As Double
 
         strText = Me(intAnzahl)
-        If Positionstext_lesen(strText, dblBetrag, dblSchwelle) = False Then Return False
-        Satzgebuehr_ermitteln(strText, dblSchwelle, dblBetrag)
+        If Positionstext_lesen(strText, dblSatz, dblWert) = False Then Return False
+        Satzgebuehr_ermitteln(strText, dblWert, dblSatz)
         PosBetrag(intAnzahl) = Format(dblWertGebuehr, "#,##0.00 €")
         Neu_Rechnen()
         Return True

@@ -505,8 +505,8 @@ Partial Public Class frmStrafkosten
         Dim row As DataGridViewRow = dgvGebuehren.Rows(intAnzahl)
         Dim txt As String = Me(intAnzahl)
         Dim bolIstBeratungshilfe As Boolean = Ist_Beratungsverguetung(txt)
-        Dim intSatz As Double, dblBasiswert As Double
-        Dim bolLesbarerText As Boolean = Positionstext_lesen(txt, intSatz, dblBasiswert)
+        Dim dblSatz As Double, dblBasiswert As Double
+        Dim bolLesbarerText As Boolean = Positionstext_lesen(txt, dblSatz, dblBasiswert)
         Using frmPos As New frmPosition(CStr(row.Cells(1).Value), Rahmen_beschreiben(intAnzahl), CStr(row.Cells(2).Value), Not row.Cells(2).ReadOnly, CStr(row.Cells(3).Value), Not row.Cells(3).ReadOnly, bolIstBeratungshilfe, PosBetrag(intAnzahl), Not row.Cells(4).ReadOnly)
             ' intZeile is captured by the callbacks passed to the dialog.
             Dim intZeile As Integer = intAnzahl

@@ -112,12 +112,12 @@ Partial Public Class frmStrafkosten
     Private Sub ToolStripButtonMandatsverwaltung_Click(sender As Object, e As EventArgs) Handles ToolStripButtonMandatsverwaltung.Click
         ' The previous sync mode is kept here and restored in Finally, so it comes back even if
         ' the dialog throws. Mode 1 applies only while the dialog is open.
-        Dim strMandatBackup As Integer = intMandatSync
+        Dim intMandatBackup As Integer = intMandatSync
         intMandatSync = 1
         Try
             frmMandat_Rechnungsauswahl.ShowDialog()
         Finally
-            intMandatSync = strMandatBackup
+            intMandatSync = intMandatBackup
         End Try
     End Sub
 

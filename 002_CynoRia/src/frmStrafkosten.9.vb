@@ -36,8 +36,8 @@ Partial Public Class frmStrafkosten
                 Continue For
             End If
             ' gebuehr_irgendwas_XY,ZZ mit Wertangabe
-            Dim intBetrag As Double
-            If Positionstext_lesen(strText, intBetrag, dblWert) Then
+            Dim dblSatz As Double
+            If Positionstext_lesen(strText, dblSatz, dblWert) Then
                 Dim strName As String = Gebuehrenname(strText)
                 Dim dblFaktor As Double = Wertfaktor(strName)
                 Dim intRolle As Integer = Wertrolle(dblWert, dblFaktor, dblHauptAlt, dblMehrAlt)
@@ -45,11 +45,11 @@ Partial Public Class frmStrafkosten
                 ' The stored value is the new value times the fee's Wertfaktor, rounded to cents;
                 ' for example, 5,000 × 0.5 gives 2,500.00.
                 Dim dblGebuehr As Double = Math.Round(neu(intRolle) * dblFaktor, 2)
-                Satzgebuehr_ermitteln(strName, dblGebuehr, intBetrag)
+                Satzgebuehr_ermitteln(strName, dblGebuehr, dblSatz)
                 ' A zero result leaves the row as it was, and it is not counted.
                 If dblWertGebuehr = 0 Then Continue For
                 ' Gebührentext anpassen
-                PosText(i) = modSatzrahmen.Positionstext(strName, intBetrag, dblGebuehr)
+                PosText(i) = modSatzrahmen.Positionstext(strName, dblSatz, dblGebuehr)
                 PosBetrag(i) = Format(dblWertGebuehr, "#,##0.00 €")
                 intAnzahl += 1
             End If
@@ -383,7 +383,7 @@ Fehler:
     Private Sub Zeile_anzeigen(intPosition As Integer)
         Dim dgvZeile As DataGridViewRow = dgvGebuehren.Rows(intPosition)
         Dim strText As String = dgvZeile.Cells(0).Value
-        Dim intBetrag As Double
+        Dim dblSatz As Double
         Dim dblHaupt As Double
         Dim dblMehr As Double
         Dim strName As String = strText
@@ -411,10 +411,10 @@ Fehler:
         ' This clears any colour left from an earlier display of this row.
         dgvZeile.Cells(4).Style.ForeColor = Nothing ' Defaultwert
 
-        If Positionstext_lesen(strText, intBetrag, dblHaupt) Then
+        If Positionstext_lesen(strText, dblSatz, dblHaupt) Then
             ' gebuehr_irgendwas_XY,ZZ mit Wertangabe
             strName = Gebuehrenname(strText)
-            strGebuehr = Format(intBetrag, "0.0#")
+            strGebuehr = Format(dblSatz, "0.0#")
             strWert = Format(dblHaupt, "#,##0.00 €")
             bolWert = True
 

@@ -56,23 +56,23 @@ Module modRechnungerstellen
                 "X", "IX", "V", "IV",
                 "I"
             }
-        Dim intNeu As String = ""
+        Dim strNeu As String = ""
 
         For intZaehler As Integer = 0 To aintWert.Length - 1
 
             ' Greedy subtraction, e.g. 14 gives X then IV, so "XIV". Zero or negative input
             ' returns "".
             Do While n >= aintWert(intZaehler)
-                intNeu &= astrRoem(intZaehler)
+                strNeu &= astrRoem(intZaehler)
                 n = n - aintWert(intZaehler)
             Loop
         Next intZaehler
 
-        Roemisch = intNeu
+        Roemisch = strNeu
     End Function
     Private Function Euro(ByVal d As Double) As String
         ' Separators come from the current culture.
-        Return CStr(Format(d, "#,##0.00 €"))
+        Return Format(d, "#,##0.00 €")
     End Function
     ''' <summary>
     ''' Schreibt die Abrechnung wegen der geleisteten Vorschüsse in den RTF-Text
