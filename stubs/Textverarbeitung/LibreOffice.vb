@@ -1,6 +1,6 @@
 ' Ersatz für LibreOffice (ProgId "com.sun.star.ServiceManager", die UNO-Brücke über COM): kein
 ' Textprogramm, sondern ein schlichtes Objektmodell mit den Mitgliedern, die das Programm spät
-' gebunden aufruft (modWordstarten, modPKHAntrag, frmStrafkosten.26). Die Dokumente sind
+' gebunden aufruft (modWordstarten, modPKHAntrag, frmStrafkosten.Menue). Die Dokumente sind
 ' clsDokument; ein früher im selben Lauf geladenes Dokument ist die aktuelle Komponente.
 ' Formatierungen werden angenommen und nicht dargestellt.
 Imports System.IO

@@ -1,6 +1,6 @@
 ' Ersatz für Microsoft Word (ProgId "Word.Application"): kein Textprogramm, sondern ein schlichtes
 ' Objektmodell mit den Mitgliedern, die das Programm spät gebunden aufruft (modWordstarten,
-' modPKHAntrag, frmStrafkosten.26), mit deren Parameternamen. Die Dokumente sind clsDokument;
+' modPKHAntrag, frmStrafkosten.Menue), mit deren Parameternamen. Die Dokumente sind clsDokument;
 ' Formatierungen werden angenommen und nicht dargestellt. Sichtbar zeigt es den Text der Dokumente.
 ' GetObject(, "Word.Application") findet kein laufendes Word.
 Imports System.Runtime.InteropServices
