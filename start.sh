@@ -8,7 +8,7 @@ wurzel=$(cd "$(dirname "$0")" && pwd)
 dokumente=${QUANOBEX_DOKUMENTE:-$HOME/QuanoBex-Dokumente}
 if [ ! -d "$dokumente/QuanoBexData" ]; then
   mkdir -p "$dokumente"
-  cp -r "$wurzel/002_CynoRia/data/QuanoBexData" "$dokumente/"
+  cp -r "$wurzel/CynoRia/data/QuanoBexData" "$dokumente/"
 fi
 export MONO_REGISTRY_PATH="$dokumente/Registry"
 schluessel="$MONO_REGISTRY_PATH/LocalMachine/software/microsoft/windows/currentversion/explorer/shell folders"

@@ -31,7 +31,7 @@ Friend NotInheritable Class Testumgebung
 
     Shared Sub New()
         Dim strOrdner As String = Path.GetDirectoryName(New Uri(GetType(Testumgebung).Assembly.CodeBase).LocalPath)
-        Do Until Directory.Exists(Path.Combine(strOrdner, "002_CynoRia"))
+        Do Until Directory.Exists(Path.Combine(strOrdner, "CynoRia"))
             strOrdner = Path.GetDirectoryName(strOrdner)
         Loop
         _Wurzel = strOrdner
@@ -60,7 +60,7 @@ Friend NotInheritable Class Testumgebung
     Friend Shared Sub Daten_zuruecksetzen()
         Dim strDaten As String = Path.Combine(_Dokumente, "QuanoBexData")
         If Directory.Exists(strDaten) Then Directory.Delete(strDaten, True)
-        Kopieren(Path.Combine(_Wurzel, "002_CynoRia", "data", "QuanoBexData"), strDaten)
+        Kopieren(Path.Combine(_Wurzel, "CynoRia", "data", "QuanoBexData"), strDaten)
     End Sub
 
     Private Shared Sub Kopieren(strVon As String, strNach As String)

@@ -8,7 +8,7 @@ dokumente=${1:-${QUANOBEX_DOKUMENTE:-$HOME/QuanoBex-Dokumente}}
 ziel="$dokumente/Mandatsverwaltung"
 mkdir -p "$ziel"
 # wie start.sh: der Datensatz wird beim ersten Mal kopiert
-[ -d "$dokumente/QuanoBexData" ] || cp -r "$(dirname "$0")/../../002_CynoRia/data/QuanoBexData" "$dokumente/"
+[ -d "$dokumente/QuanoBexData" ] || cp -r "$(dirname "$0")/../../CynoRia/data/QuanoBexData" "$dokumente/"
 cp -r "$(dirname "$0")/daten/." "$ziel/"
 printf '[Mandatsverwaltung]\r\nAktmand=12-26 Alpha\r\nPfadmand=%s/\r\nPfadarchm=%s/\r\nPfadallg=%s/\r\n' \
   "$ziel/Mandate" "$ziel/Archiv" "$ziel/Allgemein" > "$dokumente/QuanoBexData/Lokal/bdmandate.ini"
