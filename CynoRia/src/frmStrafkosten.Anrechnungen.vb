@@ -585,9 +585,9 @@ Partial Public Class frmStrafkosten
             If Ist_Anrechnungszeile(intZeile) OrElse Ist_Erhoehung(strText) Then Continue For
 
             ' Nur Satz- und Wertgebühren
-            Dim decSatz, decWert As Double
+            Dim dblSatz, dblWert As Double
             ' Only positions whose text yields a rate and a positive value take part.
-            If Not Positionstext_lesen(strText, decSatz, decWert) OrElse decWert <= 0 Then Continue For
+            If Not Positionstext_lesen(strText, dblSatz, dblWert) OrElse dblWert <= 0 Then Continue For
 
             ' Für § 15 Abs. 3 RVG abschmelzende Gebühr
             Dim intN = Gebuehrenzeile_suchen(Gebuehrenname(strText))
@@ -622,7 +622,7 @@ Partial Public Class frmStrafkosten
 
             ' Position einfügen
             liste1008.Add(New clsKuerzungsposition With
-                          {.Gebuehrenart = strKuerzung, .Satz = CDec(decSatz) + decErhoehung, .Wert = decWert,
+                          {.Gebuehrenart = strKuerzung, .Satz = CDec(dblSatz) + decErhoehung, .Wert = dblWert,
                            .Betrag = decBetrag, .Teil = VV_Teil(strText),
                            .Kennung = Tuple.Create(dgvGebuehren.Rows(intZeile), dgvGebuehren.Rows(intAnrechnungen))})
         Next intZeile

@@ -225,12 +225,12 @@ Partial Public Class frmStrafkosten
     ''' advance unchanged.
     ''' </summary>
     Private Function Vorschuss_aus_Feldern(v As clsVorschuss, strTitel As String) As Boolean
-        Dim dblBrutto As Decimal, decUStSatz As Decimal
+        Dim decBrutto As Decimal, decUStSatz As Decimal
         Dim cul As CultureInfo = CultureInfo.GetCultureInfo("de-DE")
         ' Parses with de-DE rules after dropping "€", so "1.234,56 €" gives 1234.56. Zero and
         ' negative amounts are rejected.
         If Not Decimal.TryParse(txtVorschuss_Betrag.Text.Replace("€", "").Trim(),
-                                Globalization.NumberStyles.Number, cul, dblBrutto) OrElse dblBrutto <= 0 Then
+                                Globalization.NumberStyles.Number, cul, decBrutto) OrElse decBrutto <= 0 Then
             MsgBox("Bitte geben Sie den gezahlten Betrag als Zahl größer 0 ein.", MsgBoxStyle.Information,
                    strTitel)
             txtVorschuss_Betrag.Focus()
@@ -269,7 +269,7 @@ Partial Public Class frmStrafkosten
         If v.Art = Vorschussart.Verguetung Then v.UStSatz = decUStSatz
         ' Math.Round on Decimal rounds half to even, so 10.005 becomes 10.00 and 10.015 becomes
         ' 10.02.
-        v.Brutto = Math.Round(dblBrutto, 2)
+        v.Brutto = Math.Round(decBrutto, 2)
         v.Bezeichnung = txtVorschuss_Bezeichnung.Text.Trim
         ' With number "12/24" and no date, the label becomes "Vorschuss gem. Rechnung Nr. 12/24".
         If v.Bezeichnung = "" Then v.Bezeichnung = Vorschuss_Vorschlag()

@@ -188,13 +188,13 @@ Public Module modAnrechnung
                     Else
                         ' Here the rate is primary and the amount follows from it. Example: 1.3 *
                         ' 0.5 = 0.65, so with a base fee of 500 the credit is 325.
-                        Dim dblAnrechnungssatz As Decimal = e.Satz * r.Anteil
-                        If r.Hoechstsatz IsNot Nothing AndAlso dblAnrechnungssatz > r.Hoechstsatz.Value Then
-                            dblAnrechnungssatz = r.Hoechstsatz.Value
+                        Dim decAnrechnungssatz As Decimal = e.Satz * r.Anteil
+                        If r.Hoechstsatz IsNot Nothing AndAlso decAnrechnungssatz > r.Hoechstsatz.Value Then
+                            decAnrechnungssatz = r.Hoechstsatz.Value
                             res.Gekappt = True
                         End If
-                        res.AnrechnungsSatz = dblAnrechnungssatz
-                        decBetrag = Runden(decKappungsbetrag * dblAnrechnungssatz)
+                        res.AnrechnungsSatz = decAnrechnungssatz
+                        decBetrag = Runden(decKappungsbetrag * decAnrechnungssatz)
                     End If
 
                 Case Anrechnungsart.Spezial  ' Details unten

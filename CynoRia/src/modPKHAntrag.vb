@@ -183,7 +183,7 @@ Module modPKHAntrag
         Dim an As New clsAnrechnung58 With {.Titel = If(n > 1, Roemisch(gn + 1) & ". " & strAng, "")}
 
         ' Starts at 1, so an increase before any base fee counts at its own amount.
-        Dim dblFaktor As Decimal = 1 'Faktor bei Wahlanwaltshöchstgebühr ist am Anfang nicht vorhanden
+        Dim decFaktor As Decimal = 1 'Faktor bei Wahlanwaltshöchstgebühr ist am Anfang nicht vorhanden
         For i As Integer = 0 To intGebuehrenAnzahl - 1
           ' Anrechnungszeile wird übersprungen
           If f.Ist_Anrechnungszeile(i) Then Continue For
@@ -205,7 +205,7 @@ Module modPKHAntrag
           an.Gebuehren += p.Betrag49
           If Ist_Erhoehung(f(i)) Then
             'Bei Erhöhungen nach Nr. 1008 VV RVG = vorhergehenden Faktor übernehmen
-            an.Hoechstgebuehren += Math.Round(p.Betrag49 * dblFaktor, 2, MidpointRounding.AwayFromZero)
+            an.Hoechstgebuehren += Math.Round(p.Betrag49 * decFaktor, 2, MidpointRounding.AwayFromZero)
           Else
             ' Wahlanwaltshöchstgebühr ermitteln und Faktor merken
             Dim decRWG As Decimal = f.Wahlanwalt_Hoechstgebuehr(i, p.Betrag49)
@@ -213,7 +213,7 @@ Module modPKHAntrag
             ' The factor carries over to a following increase under Nr. 1008. Example: fee 200.00
             ' with maximum fee 400.00 gives factor 2, so a following increase of 60.00 counts as
             ' 120.00. A zero fee gives factor 1 to avoid division by zero.
-            dblFaktor = If(p.Betrag49 > 0, decRWG / p.Betrag49, 1)
+            decFaktor = If(p.Betrag49 > 0, decRWG / p.Betrag49, 1)
           End If
         Next
         lstAnr.Add(an)

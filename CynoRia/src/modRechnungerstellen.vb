@@ -738,7 +738,7 @@ End Sub
             GebuehrentextR = ""
 
             ' Gebührenpositionen
-            Dim dblBetrag As Decimal
+            Dim decBetrag As Decimal
             For i = 0 To intGebuehrenAnzahl - 1
                 strGebuehrenK = frmStrafkosten.PosText(i)
                 strGebuehrenPos = frmStrafkosten.PosBetrag(i)
@@ -758,8 +758,8 @@ End Sub
                 End If
                 ' Only amounts that parse as currency in the current culture go into the e-invoice
                 ' list. Other rows appear in the text only.
-                If Decimal.TryParse(strGebuehrenPos, NumberStyles.Currency, CultureInfo.CurrentCulture, dblBetrag) Then
-                    liste.Add(strPraefix & strGebuehrenK, dblBetrag, Nothing, Nothing)
+                If Decimal.TryParse(strGebuehrenPos, NumberStyles.Currency, CultureInfo.CurrentCulture, decBetrag) Then
+                    liste.Add(strPraefix & strGebuehrenK, decBetrag, Nothing, Nothing)
                 End If
                 If Not bolGebHeader Then
                     intNummer += 1
