@@ -104,7 +104,7 @@ Public Module modTextbausteine
         If Not IO.File.Exists(strDatei) Then Exit Sub
         Dim strSchluessel = ""
         Dim sb As StringBuilder = Nothing
-        Dim blnErste As Boolean = False
+        Dim bolErste As Boolean = False
         ' Code page 1252 must match the one used when saving, or umlauts break.
         For Each strZeile As String In IO.File.ReadAllLines(strDatei, Encoding.GetEncoding(1252))
             ' A control line holds only "$key$" after trimming.
@@ -122,12 +122,12 @@ Public Module modTextbausteine
                     Exit For
                 End If
                 sb = New StringBuilder
-                blnErste = True
+                bolErste = True
             Else
                 ' Lines before the first control line are dropped.
                 If strSchluessel <> "" Then
-                    If blnErste Then
-                        blnErste = False
+                    If bolErste Then
+                        bolErste = False
                         sb.Append(strZeile)
                     Else
                         ' Lines are joined with CRLF, so "A", "B", "", "" read back as

@@ -508,11 +508,11 @@ cursor_einfuegen:
             With WordApp.Selection
                 strSchriftartname = WordApp.selection.font.name
                 dblSchriftgroesse = WordApp.selection.font.size
-                Dim lngCursorStart As Integer = .Start
+                Dim intCursorStart As Integer = .Start
                 .InsertFile(FileName:=strStrafkostenDocPfad & "straftemp.rtf")
                 .TypeParagraph()
                 WordApp.ActiveDocument.Bookmarks.Add(Name:="temp")
-                With WordApp.activedocument.range(start:=lngCursorStart _
+                With WordApp.activedocument.range(start:=intCursorStart _
                     , End:=WordApp.ActiveDocument.Bookmarks("temp").range.end)
                     .select
                 End With
