@@ -73,6 +73,17 @@ Public Class AblaufTests
                                     frm.txtBegruendungAuslagen.Select(frm.txtBegruendungAuslagen.TextLength, 0)
                                     frm.ToolStripMenuItemEinfügen.PerformClick()
                                     Assert.Equal("Fahrt zur JVAFahrt zur JVA", frm.txtBegruendungAuslagen.Text)
+                                    frm.txtBegruendungAuslagen.Select(0, 13)
+                                    frm.ToolStripMenuItemAusschneiden.PerformClick()
+                                    Assert.Equal("Fahrt zur JVA", frm.txtBegruendungAuslagen.Text)
+                                    ' In einem Feld, das kein Textfeld ist, tun Einfügen und Ausschneiden nichts.
+                                    GebuehrenTests.Knoten_klicken(frm, "Vergütungsvereinbarung")
+                                    frm.txtZeitverguetung_Beschreibung.Text = "Aktenstudium"
+                                    frm.txtZeitverguetung_Beschreibung.Focus()
+                                    Application.DoEvents()
+                                    frm.ToolStripMenuItemEinfügen.PerformClick()
+                                    frm.ToolStripMenuItemAusschneiden.PerformClick()
+                                    Assert.Equal("Aktenstudium", frm.txtZeitverguetung_Beschreibung.Text)
                                 End Sub)
     End Sub
 

@@ -298,7 +298,7 @@ Partial Public Class frmStrafkosten
         Dim intEinfuegelaenge As Integer
 
         ' Any runtime error, such as a focused control that is not a TextBox, skips the failing
-        ' statement and the method carries on.
+        ' statement and the method carries on; such a control keeps its text.
         On Error Resume Next
 
         ' Zwischenablage initialisieren
@@ -315,7 +315,7 @@ Partial Public Class frmStrafkosten
                 intEinfuegelaenge = CType(SplitContainerBerechnung.ActiveControl, TextBox).SelectionLength
                 ' Den vorhandenen Text in SplitContainerBerechnung.ActiveControl löschen
                 strOriginaltext = strOriginaltext.Remove(intEinfuegepos, intEinfuegelaenge)
-                SplitContainerBerechnung.ActiveControl.Text = strOriginaltext
+                CType(SplitContainerBerechnung.ActiveControl, TextBox).Text = strOriginaltext
             Else
                 Clipboard.SetDataObject(CType(SplitContainerMain.ActiveControl, TextBox).SelectedText)
                 strOriginaltext = CType(SplitContainerMain.ActiveControl, TextBox).Text
@@ -375,13 +375,12 @@ Partial Public Class frmStrafkosten
         ' Mono returns Nothing for an empty clipboard, Windows an empty data object.
         If clpObj Is Nothing OrElse Not clpObj.GetDataPresent(DataFormats.Text) Then Exit Sub
         ' Assigning SelectedText replaces the selection, or inserts at the caret when nothing is
-        ' selected. The focused control must be a TextBox, because CType raises an exception
-        ' otherwise.
+        ' selected. A focused control that is not a TextBox is left as it is.
         If Me.ActiveControl.Name = "SplitContainerMain" Then
             If SplitContainerMain.ActiveControl.Name = "SplitContainerBerechnung" Then
-                CType(SplitContainerBerechnung.ActiveControl, TextBox).SelectedText = CStr(clpObj.GetData(DataFormats.Text))
+                If TypeOf SplitContainerBerechnung.ActiveControl Is TextBox Then CType(SplitContainerBerechnung.ActiveControl, TextBox).SelectedText = CStr(clpObj.GetData(DataFormats.Text))
             Else
-                CType(SplitContainerMain.ActiveControl, TextBox).SelectedText = CStr(clpObj.GetData(DataFormats.Text))
+                If TypeOf SplitContainerMain.ActiveControl Is TextBox Then CType(SplitContainerMain.ActiveControl, TextBox).SelectedText = CStr(clpObj.GetData(DataFormats.Text))
             End If
         End If
     End Sub
