@@ -159,6 +159,18 @@ Public Class GebuehrenTests
                                     ' 2025: 10.000 € ergeben 652,00 €
                                     Assert.Equal("847,60 €", frm.PosBetrag(0))
                                     Assert.Equal("782,40 €", frm.PosBetrag(1))
+                                    ' Ein Satz außerhalb des Rahmens wird abgewiesen; wer den Dialog dann schließt, trägt in der neuen Angelegenheit nichts ein.
+                                    frm.tabAngelegenheiten.SelectedTab = frm.tpAngelegenheitNeu
+                                    Application.DoEvents()
+                                    Knoten_klicken(frm, "Außergerichtliche Tätigkeit - Teil 2")
+                                    Testumgebung.Bedienen(Of frmWert)(Sub(f)
+                                                                          f.txtWert.Text = "8000"
+                                                                          f.txtGebuhrenSatz.Text = "3,0"
+                                                                          f.btnOK.PerformClick()
+                                                                          f.Close()
+                                                                      End Sub)
+                                    Gebuehr_klicken(frm, "VV 2300 Geschäftsgebühr")
+                                    Assert.Equal(0, frm.dgvGebuehren.Rows.Count)
                                 End Sub)
     End Sub
 End Class

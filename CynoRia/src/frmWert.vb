@@ -94,7 +94,8 @@ Public Class frmWert
     Private Sub frmWert_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
 
         ' Resets to plain value mode, so the next caller must call Satzrahmen_setzen again to get
-        ' a rate range.
+        ' a rate range. Closed without OK, e.g. by the close box, the dialog counts as cancelled.
+        If Me.DialogResult <> DialogResult.OK Then dblWert = -1
         bolSatzAbfragen = False
         dblWertVorgabe = 0
 
